@@ -89,7 +89,7 @@ Partial Public Class Databinding
                 ' Dock keys are attached only while newobject reports IsNew. This scans every key
                 ' row for every exception, so the cost grows as exceptions times keys. A null
                 ' ExceptionSequence cannot be parsed as a Guid and aborts the whole load.
-                For Each dockkey As Guid In (From ODK As DataRow In datatableExceptionDockKeys.Rows Where New Guid(ODK("ExceptionSequence").ToString) = newobject.ExceptionID And newobject.IsNew = True Select ODK("LoadingDockID"))
+                For Each dockkey As Guid In (From ODK As DataRow In datatableExceptionDockKeys.Rows Where New Guid(ODK("ExceptionSequence").ToString) = newobject.LoadingDockExceptionID And newobject.IsNew = True Select ODK("LoadingDockID"))
                     newobject.LoadingDocks.Add(dockkey)
                 Next
 
@@ -152,7 +152,7 @@ Partial Public Class Databinding
 
                 ' Same rule as the dock keys: object IDs are attached only while IsNew is True. A
                 ' null RecurrenceSequence fails the Guid parse and aborts the whole load.
-                For Each OKey As Guid In (From ORKey As DataRow In datatableRecurrenceObjectKeys.Rows Where New Guid(ORKey("RecurrenceSequence").ToString) = newobject.ObjectID And newobject.IsNew = True Select ORKey("ObjectID"))
+                For Each OKey As Guid In (From ORKey As DataRow In datatableRecurrenceObjectKeys.Rows Where New Guid(ORKey("RecurrenceSequence").ToString) = newobject.RecurrenceID And newobject.IsNew = True Select ORKey("ObjectID"))
                     newobject.RecurringObjects.Add(OKey)
                 Next
 

@@ -95,7 +95,7 @@ Partial Public Class Databinding
                 ' key rows. An exception with no key rows gets an empty LoadingDocks list.
                 loadingdocks = From row As DataRow In (From row1 As Object In datatableExceptionDockKeys.Rows _
                                                        Select CType(row1, DataRow)) _
-                                Where CType(row.Item("ExceptionID"), Guid) = newException.ExceptionID _
+                                Where CType(row.Item("ExceptionID"), Guid) = newException.LoadingDockExceptionID _
                                 Select CType(row.Item("LoadingDockID"), Object)
                 ' Each selected value is unboxed to Guid here, so a LoadingDockID that is not a
                 ' Guid throws and aborts the whole load.

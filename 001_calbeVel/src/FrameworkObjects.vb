@@ -1439,6 +1439,15 @@ Public Class FrameworkObjects
             End Set
         End Property
 
+        ''' <summary>
+        ''' True until the object is attached to a data row, by a load or by AddNew.
+        ''' </summary>
+        Public ReadOnly Property IsNew() As Boolean
+            Get
+                Return l_DataRow Is Nothing
+            End Get
+        End Property
+
         Public Sub New(ByRef objSELLEREXObjects As objSELLEREXObjects)
             l_RecurrenceID = Guid.NewGuid()
             l_SELLEREXObject = objSELLEREXObjects
@@ -1612,6 +1621,15 @@ Public Class FrameworkObjects
             Set(ByVal value As Object)
                 l_Tag = value
             End Set
+        End Property
+
+        ''' <summary>
+        ''' True until the object is attached to a data row, by a load or by AddNew.
+        ''' </summary>
+        Public ReadOnly Property IsNew() As Boolean
+            Get
+                Return l_DataRow Is Nothing
+            End Get
         End Property
 
         Public Sub New(ByRef objSELLEREXObjects As objSELLEREXObjects)

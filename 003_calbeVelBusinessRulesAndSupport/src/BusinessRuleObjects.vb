@@ -498,7 +498,7 @@ Public Class BusinessRuleObjects
             If requestObject.Action = RequestAction.Add Or requestObject.Action = RequestAction.Change Then
                 Dim checkException As objRecurrence = CType(requestObject.Source, objRecurrence)
                 ' Recurrences for any other object type pass without a check.
-                If checkException.ObjectType = RecurrenceObjectType.objLoadingDockException Then
+                If checkException.ObjectType = RecurrenceObjectType.DockException Then
                     Dim newConflicts As New LoadingDockExceptionConflicts
                     Dim AdddedLoadingDock As objLoadingDock = requestObject.Options.getParamater("AddedDock")
                     Dim loadingDocks As New List(Of objLoadingDock)

@@ -23,7 +23,7 @@ Public Class SupportObjects
                     ' The shipment may already be in the dock's list, and matching IDs keep it
                     ' from clashing with itself.
                     If shipment2Test.ShipmentID <> curShipment.ShipmentID Then
-                        results.q.Add(curShipment)
+                        results.conflictingShipments.Add(curShipment)
                     End If
                 End If
 
@@ -104,7 +104,7 @@ Public Class SupportObjects
 
                         Next
 
-                    Case RecurrenceTypes.FixedDate
+                    Case RecurrenceTypes.Weekly
                         Dim fixedDateColl As New List(Of DateTime)
 
                         ' Dates come from FixedDates for the range, frequency and days of
@@ -130,7 +130,7 @@ Public Class SupportObjects
 
                         Next
 
-                    Case RecurrenceTypes.NoEnd
+                    Case RecurrenceTypes.Custom
 
                         Dim datesOverTime As New List(Of DateTime)
 
@@ -177,7 +177,7 @@ Public Class SupportObjects
                 For Each curShipment As objShipment In curLoadingDock.Shipments
 
                     If timeOverlap(LoadingDockException2Test.StartDate, LoadingDockException2Test.EndDate, curShipment.SchedStartTime, curShipment.SchedEndTime, 15) Then
-                        results.r.Add(curShipment)
+                        results.conflictingShipments.Add(curShipment)
                     End If
 
                 Next
@@ -222,7 +222,7 @@ Public Class SupportObjects
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
                                        15) Then
 
-                                    results.r.Add(curShipment)
+                                    results.conflictingShipments.Add(curShipment)
 
                                 End If
 
@@ -245,13 +245,13 @@ Public Class SupportObjects
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
                                        15) Then
 
-                                    results.r.Add(curShipment)
+                                    results.conflictingShipments.Add(curShipment)
 
                                 End If
 
                             Next
 
-                        Case RecurrenceTypes.FixedDate
+                        Case RecurrenceTypes.Weekly
 
                             Dim fixedDateColl As New List(Of DateTime)
 
@@ -269,13 +269,13 @@ Public Class SupportObjects
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
                                        15) Then
 
-                                    results.r.Add(curShipment)
+                                    results.conflictingShipments.Add(curShipment)
 
                                 End If
 
                             Next
 
-                        Case RecurrenceTypes.NoEnd
+                        Case RecurrenceTypes.Custom
 
                             Dim datesOverTime As New List(Of DateTime)
 
@@ -288,7 +288,7 @@ Public Class SupportObjects
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
                                        15) Then
 
-                                    results.r.Add(curShipment)
+                                    results.conflictingShipments.Add(curShipment)
 
                                 End If
 
@@ -339,7 +339,7 @@ Public Class SupportObjects
     End Function
 
     ''' <summary>
-    ''' Result of testShipmentConflict. q holds clashing shipments, exceptionConflicts holds
+    ''' Result of testShipmentConflict. conflictingShipments holds clashing shipments, exceptionConflicts holds
     ''' single closures and recurringExceptionConflicts holds recurrences. The lists start
     ''' empty, so they are never Nothing unless a caller sets one.
     ''' </summary>
@@ -349,7 +349,7 @@ Public Class SupportObjects
         Private l_recurringExceptionConflicts As New List(Of objRecurrence)
         Private l_errorEncountered As Exception
 
-        Public Property q As List(Of objShipment)
+        Public Property conflictingShipments As List(Of objShipment)
             Get
                 Return l_shipmentConflicts
             End Get
@@ -389,14 +389,14 @@ Public Class SupportObjects
     End Class
 
     ''' <summary>
-    ''' Result of the two closure tests. r holds the shipments hit, and errorEncountered holds
+    ''' Result of the two closure tests. conflictingShipments holds the shipments hit, and errorEncountered holds
     ''' any failure.
     ''' </summary>
     Public Class LoadingDockExceptionConflicts
         Private l_ShipmentConflicts As New List(Of objShipment)
         Private l_errorEncountered As Exception
 
-        Public Property r As List(Of objShipment)
+        Public Property conflictingShipments As List(Of objShipment)
             Get
                 Return l_ShipmentConflicts
             End Get
