@@ -87,9 +87,8 @@ Partial Public Class Databinding
                 MapData(newobject, datarow, datatableLoadingDockExceptions.Columns, cmapLoadingDockExceptions)
 
                 ' Dock keys are attached only while newobject reports IsNew. This scans every key
-                ' row for every exception, so the cost grows as exceptions times keys. A null
-                ' ExceptionSequence cannot be parsed as a Guid and aborts the whole load.
-                For Each dockkey As Guid In (From ODK As DataRow In datatableExceptionDockKeys.Rows Where New Guid(ODK("ExceptionSequence").ToString) = newobject.LoadingDockExceptionID And newobject.IsNew = True Select ODK("LoadingDockID"))
+                ' row for every exception, so the cost grows as exceptions times keys.
+                For Each dockkey As Guid In (From ODK As DataRow In datatableExceptionDockKeys.Rows Where New Guid(ODK("LoadingDockExceptionID").ToString) = newobject.LoadingDockExceptionID And newobject.IsNew = True Select ODK("LoadingDockID"))
                     newobject.LoadingDocks.Add(dockkey)
                 Next
 
@@ -150,9 +149,8 @@ Partial Public Class Databinding
                 Dim newobject As New FrameworkObjects.objRecurrence(SELLEREXObjects)
                 MapData(newobject, datarow, datatableRecurrences.Columns, cmapRecurrences)
 
-                ' Same rule as the dock keys: object IDs are attached only while IsNew is True. A
-                ' null RecurrenceSequence fails the Guid parse and aborts the whole load.
-                For Each OKey As Guid In (From ORKey As DataRow In datatableRecurrenceObjectKeys.Rows Where New Guid(ORKey("RecurrenceSequence").ToString) = newobject.RecurrenceID And newobject.IsNew = True Select ORKey("ObjectID"))
+                ' Same rule as the dock keys: object IDs are attached only while IsNew is True.
+                For Each OKey As Guid In (From ORKey As DataRow In datatableRecurrenceObjectKeys.Rows Where New Guid(ORKey("RecurrenceID").ToString) = newobject.RecurrenceID And newobject.IsNew = True Select ORKey("ObjectID"))
                     newobject.RecurringObjects.Add(OKey)
                 Next
 

@@ -95,7 +95,7 @@ Partial Public Class Databinding
                 ' key rows. An exception with no key rows gets an empty LoadingDocks list.
                 loadingdocks = From row As DataRow In (From row1 As Object In datatableExceptionDockKeys.Rows _
                                                        Select CType(row1, DataRow)) _
-                                Where CType(row.Item("ExceptionID"), Guid) = newException.LoadingDockExceptionID _
+                                Where CType(row.Item("LoadingDockExceptionID"), Guid) = newException.LoadingDockExceptionID _
                                 Select CType(row.Item("LoadingDockID"), Object)
                 ' Each selected value is unboxed to Guid here, so a LoadingDockID that is not a
                 ' Guid throws and aborts the whole load.
@@ -158,7 +158,7 @@ Partial Public Class Databinding
                 exceptionobjectids = From row As DataRow In (From row1 As Object In datatableRecurrenceObjectKeys.Rows _
                                                              Select CType(row1, DataRow)) _
                                      Where CType(row.Item("RecurrenceID"), Guid) = newRecurrence.RecurrenceID _
-                                     Select CType(row.Item("ExceptionID"), Object)
+                                     Select CType(row.Item("ObjectID"), Object)
                 For Each newExceptionObjectID In exceptionobjectids
                     newRecurrence.RecurringObjects.Add(newExceptionObjectID)
                 Next

@@ -494,7 +494,7 @@ Partial Public Class Databinding
         ' Reads only rows already in datatableShipments and runs no query, so shipments are
         ' available only after LoadAllData has filled the table.
         Dim rowList = From row As DataRow In Me.datatableShipments.Rows _
-                        Where IsDBNull(row.Item(Me.GetColumnMap(Me.cmapShipments, "ParentWarehouseID"))) OrElse row.Item(Me.GetColumnMap(Me.cmapShipments, "ParentWarehouseID")) Is String.Empty _
+                        Where IsDBNull(row.Item(Me.GetColumnMap(Me.cmapShipments, "LoadingDockID"))) OrElse row.Item(Me.GetColumnMap(Me.cmapShipments, "LoadingDockID")).Equals(Guid.Empty) _
                         Select row
         For Each row As DataRow In rowList
             Dim objShipment As New objShipment(Me.SELLEREXObjects)
@@ -519,7 +519,7 @@ Partial Public Class Databinding
 
         Dim lstOrderHeaders As New List(Of objOrderHeader)
         Dim rowList = From row As DataRow In Me.datatableOrderHeaders.Rows _
-                        Where IsDBNull(row.Item(Me.GetColumnMap(Me.cmapOrderHeaders, "ParentWarehouseID"))) OrElse row.Item(Me.GetColumnMap(Me.cmapOrderHeaders, "ParentWarehouseID")) Is String.Empty _
+                        Where IsDBNull(row.Item(Me.GetColumnMap(Me.cmapOrderHeaders, "ShipmentID"))) OrElse row.Item(Me.GetColumnMap(Me.cmapOrderHeaders, "ShipmentID")).Equals(Guid.Empty) _
                         Select row
         ' Each order header gets its details from datatableOrderDetails. Details already loaded
         ' for other headers are not filtered out by warehouse.
