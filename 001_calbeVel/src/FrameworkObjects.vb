@@ -39,6 +39,7 @@ Public Class FrameworkObjects
     Public Enum ShipmentTypes
         Inbound
         Outbound
+        Cross_Dock
     End Enum
     ''' <summary>
     ''' Daily steps Frequency days, Monthly steps Frequency months, and Weekly steps Frequency weeks

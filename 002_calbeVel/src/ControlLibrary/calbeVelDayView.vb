@@ -551,7 +551,7 @@ Partial Public Class calbeVelDayView
             Next
 
             For Each objRc In Me.MainSELLEREXObjects.Recurrences
-                If objRc.ObjectType = RecurrenceObjectType.LoadingDockException Then
+                If objRc.ObjectType = RecurrenceObjectType.DockException Then
                     If objRc.RecurringObjects.Contains(l_LoadingDock.LoadingDockID) Then
                         Select Case objRc.RecurrenceType
                             Case RecurrenceTypes.Daily

@@ -372,7 +372,7 @@ Public Class calbeVelDetailList
                                             ' enum's zero value. A value matching neither case
                                             ' still adds the header, with no children.
                                             Select Case RecurrenceObjectTypeProperty
-                                                Case FrameworkObjects.RecurrenceObjectType.LoadingDock
+                                                Case FrameworkObjects.RecurrenceObjectType.DockException
                                                     For Each LoadingDock As System.Guid In LoadingDocks
                                                         Dim currentLoadingDock As objLoadingDock = mySELLEREXObjects.GetLoadingDockFromGUID(LoadingDock)
                                                         Dim li As New Dbi.WinControl.dbiNodeItem(currentLoadingDock.Description)

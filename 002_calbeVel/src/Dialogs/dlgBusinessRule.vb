@@ -89,7 +89,7 @@ Public Class dlgBusinessRule
             ' does nothing, so Allow, BRResponse and the event arguments keep whatever they held
             ' before.
             Select Case l_EventName
-                Case EventMethods.dbiSchedule_AfterTimeBarInsert
+                Case EventMethods.dbiSchedule_AfterTimeBarInserted
                     .dbiSchedule_AfterTimeBarInsert()
 
                 Case EventMethods.dbiSchedule_BeforeTimeBarSize
@@ -101,43 +101,43 @@ Public Class dlgBusinessRule
                 Case EventMethods.dbiSchedule_BeforeTimeBarRemove
                     .dbiSchedule_BeforeTimeBarRemove()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXWarehouseDelete
+                Case EventMethods.ObjectMenu_WarehouseDelete
                     .ObjectMenu_WarehouseDelete()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXLoadingDockTransferToWarehouse
+                Case EventMethods.ObjectMenu_LoadingDockTransferToWarehouse
                     .ObjectMenu_LoadingDockTransferToWarehouse()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXLoadingDockDelete
+                Case EventMethods.ObjectMenu_LoadingDockDelete
                     .ObjectMenu_LoadingDockDelete()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXLoadingDockCargoTypeChange
+                Case EventMethods.ObjectMenu_LoadingDockCargoTypeChange
                     .ObjectMenu_LoadingDockCargoTypeChange()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXShipmentTransferToLoadingDock
+                Case EventMethods.ObjectMenu_ShipmentTransferToLoadingDock
                     .ObjectMenu_ShipmentTransferToLoadingDock()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXShipmentDelete
+                Case EventMethods.ObjectMenu_ShipmentDelete
                     .ObjectMenu_ShipmentDelete()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXOrderHeaderDelete
+                Case EventMethods.ObjectMenu_OrderHeaderDelete
                     .ObjectMenu_OrderHeaderDelete()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXOrderDetailCargoTypeChange
+                Case EventMethods.ObjectMenu_OrderDetailCargoTypeChange
                     .ObjectMenu_OrderDetailCargoTypeChange()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXOrderDetailDelete
+                Case EventMethods.ObjectMenu_OrderDetailDelete
                     .ObjectMenu_OrderDetailDelete()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXLoadingDockExceptionRemoveLoadingDock
+                Case EventMethods.ObjectMenu_LoadingDockExceptionRemoveLoadingDock
                     .ObjectMenu_LoadingDockExceptionRemoveLoadingDock()
 
-                Case EventMethods.dbiObjectMenu_SELLEREXLoadingDockExceptionAddLoadingDock
+                Case EventMethods.ObjectMenu_LoadingDockExceptionAddLoadingDock
                     .ObjectMenu_LoadingDockExceptionAddLoadingDock()
 
-                Case EventMethods.dbiObjectMenu_WSFRLoadingDockExceptionRemoveLoadingDock
+                Case EventMethods.ObjectMenu_RecurrenceLoadingDockExceptionRemoveLoadingDock
                     .ObjectMenu_RecurrenceLoadingDockExceptionRemoveLoadingDock()
 
-                Case EventMethods.dbiObjectMenu_WSFRLoadingDockExceptionAddLoadingDock
+                Case EventMethods.ObjectMenu_RecurrenceLoadingDockExceptionAddLoadingDock
                     .ObjectMenu_RecurrenceLoadingDockExceptionAddLoadingDock()
 
                 Case EventMethods.DbiDayView1_BeforeAppointmentChange
@@ -180,7 +180,7 @@ Public Class dlgBusinessRule
         ' outright.
         Me.BRResponse = MainBusinessRules.g_businessRules.ProcessRules(objToProcess, RuleType, businessruleParameters)
 
-        If Me.BRResponse.Level > calbeVel.BusinessRulesAndSupport.BusinessRuleObjects.BusinessRuleLevel.OK Then
+        If Me.BRResponse.Level > calbeVel.BusinessRulesAndSupport.BusinessRuleObjects.ResponseLevel.Passed Then
             ' now fill the listbox of the Busines Rule Response
             Dim BusinessRuleResponseText As String = ""
             Dim oDbiList As Dbi.WinControl.dbiNodeItem
@@ -225,7 +225,7 @@ Public Class dlgBusinessRule
             'problem: removal of the timebar -> can only be removed before addition
             If objSchedule.BusinessRulesOnShipmentAdd Then
                 Me.ProcessRule(oShipmentArgs.argShipment, _
-                BusinessRuleObjects.RequestAction.Processing_Add, _
+                BusinessRuleObjects.RequestAction.Add, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
                             "Do you want to override and allow the adding of the shipment?", Me.ParentForm)
@@ -269,7 +269,7 @@ Public Class dlgBusinessRule
             'Business Rule, if the shipment does not fit returnt the shipment to its original place
             If objSchedule.BusinessRulesOnShipmentChange Then
                 Me.ProcessRule(oShipmentArgsMove.argShipment, _
-                BusinessRuleObjects.RequestAction.Processing_Move, _
+                BusinessRuleObjects.RequestAction.Change, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
                             "Do you want to override and allow the change of the shipment?", Me.ParentForm)
@@ -303,7 +303,7 @@ Public Class dlgBusinessRule
 
             If objSchedule.BusinessRulesOnShipmentChange Then
                 Me.ProcessRule(oShipmentArgsMove.argShipment, _
-                BusinessRuleObjects.RequestAction.Processing_Move, _
+                BusinessRuleObjects.RequestAction.Change, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
                 "Do you want to override and allow the change of the shipment?", Me.ParentForm)
@@ -347,7 +347,7 @@ Public Class dlgBusinessRule
             'Business Rule, if the shipment does not fit returnt the shipment to its original place
             If objSchedule.BusinessRulesOnShipmentRemove Then
                 Me.ProcessRule(oShipmentArgs.argShipment, _
-                BusinessRuleObjects.RequestAction.Processing_Remove, _
+                BusinessRuleObjects.RequestAction.Remove, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
                             "Do you want to override and allow the removal of the shipment?", Me.ParentForm)
@@ -394,7 +394,7 @@ Public Class dlgBusinessRule
 
             'Business Rule, check if the loadingdock is not added in an exception, block of time
             Me.ProcessRule(oWarehouseArgs.argsWarehouseToDelete, _
-            BusinessRuleObjects.RequestAction.Processing_Remove, _
+            BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the removal of the Warehouse?", Me.ParentForm)
@@ -428,7 +428,7 @@ Public Class dlgBusinessRule
 
             'define code
             Me.ProcessRule(oLoadingDockArgs.argsLoadingDock, _
-            BusinessRuleObjects.RequestAction.Processing_Move, _
+            BusinessRuleObjects.RequestAction.Change, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Shipment to be transferred?", Me.ParentForm)
@@ -465,7 +465,7 @@ Public Class dlgBusinessRule
 
             'Business Rule, check if the loadingdock is not added in an exception, block of time
             Me.ProcessRule(oLoadingDockArgs.argsLoadingDockToDelete, _
-            BusinessRuleObjects.RequestAction.Processing_Remove, _
+            BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Loading Dock to be Deleted?", Me.ParentForm)
@@ -499,7 +499,7 @@ Public Class dlgBusinessRule
 
             'Business Rule, check if the loadingdock is not added in an exception, block of time
             Me.ProcessRule(oLoadingDockArgs.argsLoadingDock, _
-            BusinessRuleObjects.RequestAction.Processing_Move, _
+            BusinessRuleObjects.RequestAction.Change, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the change of the Cargo Types on the Loading Dock?", Me.ParentForm)
@@ -533,7 +533,7 @@ Public Class dlgBusinessRule
 
             'define code
             Me.ProcessRule(oLoadingDockArgs.argsShipment, _
-            BusinessRuleObjects.RequestAction.Processing_Move, _
+            BusinessRuleObjects.RequestAction.Change, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the shipment to be transferred?", Me.ParentForm)
@@ -565,7 +565,7 @@ Public Class dlgBusinessRule
 
             'define code
             Me.ProcessRule(oShipmentArgs.argsShipmentToDelete, _
-            BusinessRuleObjects.RequestAction.Processing_Remove, _
+            BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Shipment to be Deleted?", Me.ParentForm)
@@ -597,7 +597,7 @@ Public Class dlgBusinessRule
             oShipmentArgs = Me.l_EventArgs
 
             Me.ProcessRule(oShipmentArgs.argsOrderHeaderToDelete, _
-            BusinessRuleObjects.RequestAction.Processing_Remove, _
+            BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Order to be Deleted?", Me.ParentForm)
@@ -630,7 +630,7 @@ Public Class dlgBusinessRule
 
             'define code
             Me.ProcessRule(oOrderDetail.argsOrderDetail, _
-            BusinessRuleObjects.RequestAction.Processing_Move, _
+            BusinessRuleObjects.RequestAction.Change, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the cargo type change on the Order Detail?", Me.ParentForm)
@@ -664,7 +664,7 @@ Public Class dlgBusinessRule
             oOrderDetail = Me.l_EventArgs
 
             'define code
-            Me.ProcessRule(oOrderDetail.argsOrderDetailToDelete, BusinessRuleObjects.RequestAction.Processing_Remove, _
+            Me.ProcessRule(oOrderDetail.argsOrderDetailToDelete, BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Order Detail to be Deleted?", Me.ParentForm)
@@ -695,7 +695,7 @@ Public Class dlgBusinessRule
             oLoadingDockArgs = Me.l_EventArgs
 
             'define code
-            Me.ProcessRule(oLoadingDockArgs.argsLoadingDockExceptionToRemoveFrom, BusinessRuleObjects.RequestAction.Processing_Remove, _
+            Me.ProcessRule(oLoadingDockArgs.argsLoadingDockExceptionToRemoveFrom, BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Loading Dock to be removed from the Exception?", Me.ParentForm)
@@ -732,7 +732,7 @@ Public Class dlgBusinessRule
             businessruleParamenters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
 
             'Business Rule, check if the loadingdock is not added in a block off time
-            Me.ProcessRule(oLoadingDockArgs.argsLoadingDockException, BusinessRuleObjects.RequestAction.Processing_Add, _
+            Me.ProcessRule(oLoadingDockArgs.argsLoadingDockException, BusinessRuleObjects.RequestAction.Add, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
                             "Do you want to override and allow the Loading Dock to be add to the Exception?", Me.ParentForm, businessruleParamenters)
@@ -763,7 +763,7 @@ Public Class dlgBusinessRule
             oLoadingDockArgs = Me.l_EventArgs
 
             'Business Rule, check if the loadingdock is not added in an exception, block of time
-            Me.ProcessRule(oLoadingDockArgs.argsRecurrenceLoadingDockExceptionToRemoveFrom, BusinessRuleObjects.RequestAction.Processing_Remove, _
+            Me.ProcessRule(oLoadingDockArgs.argsRecurrenceLoadingDockExceptionToRemoveFrom, BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Loading Dock to be removed from the recurring Exception?", Me.ParentForm)
@@ -798,7 +798,7 @@ Public Class dlgBusinessRule
             businessruleParamenters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
 
             'Business Rule, check if the loadingdock is not added in an exception, recurrence
-            Me.ProcessRule(oLoadingDockArgs.argsRecurrence, BusinessRuleObjects.RequestAction.Processing_Add, Me.l_BusinessRulesToApply, _
+            Me.ProcessRule(oLoadingDockArgs.argsRecurrence, BusinessRuleObjects.RequestAction.Add, Me.l_BusinessRulesToApply, _
                             "Business Rule Violation(s)... " & vbNewLine & _
                          "Do you want to override and allow the Loading Dock to be added to the recurring Exception?", Me.ParentForm, businessruleParamenters)
             oLoadingDockArgs.AllowAdd = Me.Allow
@@ -829,7 +829,7 @@ Public Class dlgBusinessRule
             'define code
             'Business Rule, if the shipment does not fit returnt the shipment to its original place
             Me.ProcessRule(oDayViewArgsShipmentChange.argShipment, _
-            BusinessRuleObjects.RequestAction.Processing_Move, _
+            BusinessRuleObjects.RequestAction.Change, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                     "Do you want to override and allow the changes to the shipment?", Me.ParentForm)
@@ -872,7 +872,7 @@ Public Class dlgBusinessRule
             'Business Rule, if the shipment does not fit remove the shipment and timebar
             'problem: removal of the timebar -> can only be removed before addition
             Me.ProcessRule(oDayViewArgs.argShipment, _
-            BusinessRuleObjects.RequestAction.Processing_Add, _
+            BusinessRuleObjects.RequestAction.Add, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the creation of the shipment?", Me.ParentForm)

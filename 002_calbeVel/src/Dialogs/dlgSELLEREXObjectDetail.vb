@@ -72,7 +72,7 @@ Public Class dlgSELLEREXObjectDetail
                 l_Dlg = New dlgBusinessRule(SELLEREXBusinessRules)
                 ' The rules run against the object after the edited values were applied, so they
                 ' see the new values.
-                l_Dlg.StartProcessSynch(Me.ObjectToDisplay, calbeVel.BusinessRulesAndSupport.BusinessRuleObjects.RequestAction.Save, Nothing)
+                l_Dlg.StartProcessSynch(Me.ObjectToDisplay, calbeVel.BusinessRulesAndSupport.BusinessRuleObjects.RequestAction.Change, Nothing)
                 l_bAllow = l_Dlg.Allow
                 l_Dlg.Dispose()
 

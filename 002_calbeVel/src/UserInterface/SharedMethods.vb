@@ -81,7 +81,7 @@ Namespace UserInterface
                     t = CtrlToEvaluate.Value
                 Case GetType(MaskedTextBox).ToString
                     t = CtrlToEvaluate.Text
-                Case GetType(calbeVel.ControlLibrary.dbiDateTime).ToString
+                Case GetType(calbeVel.ControlLibrary.zalvevikDateTime).ToString
                     t = CtrlToEvaluate.DateTimeValue
                 Case Else
                     t = Nothing

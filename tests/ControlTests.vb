@@ -1,0 +1,82 @@
+Imports System.ComponentModel
+Imports System.Drawing.Printing
+Imports calbeVel.ControlLibrary
+Imports Dbi.WinControl.DayView
+Imports Dbi.WinControl.List
+Imports Dbi.WinControl.Schedule
+
+''' <summary>
+''' The controls' jobs that need no database, as a host creates the controls: the weekday picker,
+''' the style schemes and the print-settings panels.
+''' </summary>
+Public Class ControlTests
+
+    <Fact>
+    Public Sub RecurrenceDaysOfWeek_ShowsTheDaysAndReadsBackTheTickedBoxes()
+        Dim picker As New RecurrenceDaysOfWeek(New Byte() {2, 7})
+        Assert.True(CType(picker.Controls.Find("ckbSunday", True).Single(), CheckBox).Checked)
+        Assert.False(CType(picker.Controls.Find("ckbMonday", True).Single(), CheckBox).Checked)
+
+        CType(picker.Controls.Find("ckbFriday", True).Single(), CheckBox).Checked = True
+        Dim reported As Byte() = Nothing
+        AddHandler picker.DaysOfWeekValidating, Sub(sender, e, days) reported = days
+        GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(picker, {New CancelEventArgs})
+        Assert.Equal(New Byte() {2, 5, 7}, picker.DaysOfWeek)
+        Assert.Equal(New Byte() {2, 5, 7}, reported)
+    End Sub
+
+    <Fact>
+    Public Sub StyleSchemes_StyleTheScheduleTheDayViewAndTheList()
+        Dim red = dbiStylerOptions.GetResources("Red")
+        Dim styler As New calbeVelStyleControls
+        Dim schedule As New dbiSchedule
+        styler.ImportXMLWithXMLString(New dbiStylerOptions.dbiScheduleStyleOptions, schedule, red.ScheduleXML)
+        Assert.Equal(Color.FromArgb(190, 40, 40).ToArgb(), schedule.TimeBarBackColor.ToArgb())
+        Assert.Equal(Dbi.enumFillType.Gradient, schedule.RulerFillType)
+        Assert.Equal(Color.Empty, schedule.TitleBackColorMiddle)
+
+        Dim dayView As New dbiDayView
+        styler.ImportXMLWithXMLString(New dbiStylerOptions.dbiDayViewStyleOptions, dayView, red.DayViewXML)
+        Assert.Equal(Color.FromArgb(190, 40, 40).ToArgb(), dayView.TitleBackColor.ToArgb())
+        Assert.Equal(enumTodayDisplayStyle.RoundRectangle, dayView.TodayDisplayStyle)
+
+        Dim list As New dbiList
+        styler.ImportXMLWithXMLString(New dbiStylerOptions.dbiListStyleOptions, list, red.dbiListXML)
+        Assert.Equal(Color.FromArgb(190, 40, 40).ToArgb(), list.TitleBackColor.ToArgb())
+        Assert.Equal(Dbi.WinControl.enumLineType.DotLine, list.LineType)
+
+        ' An unknown scheme gets the blue set.
+        Assert.Equal(dbiStylerOptions.GetResources("Blue").ScheduleXML, dbiStylerOptions.GetResources("Teal").ScheduleXML)
+    End Sub
+
+    <Fact>
+    Public Sub PrintSettingsPanels_CarryEachControlsSettingsOver()
+        Dim printer As New PrinterSettings
+        Dim schedule As New dbiSchedule With {.PrintTitle = "Docks", .PrintSubTitle = "North", .PrintFont = New Font("Arial", 9), .PrintReportType = Dbi.WinControl.enumPrintReportType.TimeSpan, .PrintTitleAlign = ContentAlignment.TopCenter}
+        Dim schedulePanel As New dbiSchedulePrintSettings
+        schedulePanel.LoadSettingsFromSchedule(schedule, printer)
+        Dim scheduleCopy As New dbiSchedule
+        schedulePanel.ApplySettingsToSchedule(scheduleCopy, printer)
+        Assert.Equal({"Docks", "North"}, {scheduleCopy.PrintTitle, scheduleCopy.PrintSubTitle})
+        Assert.Equal(Dbi.WinControl.enumPrintReportType.TimeSpan, scheduleCopy.PrintReportType)
+        Assert.Equal(ContentAlignment.TopCenter, scheduleCopy.PrintTitleAlign)
+
+        Dim dayView As New dbiDayView With {.PrintTitle = "Day", .PrintTimeStart = 360, .PrintTimeEnd = 1080, .PrintDisplayColumns = 3}
+        Dim dayPanel As New dbiDayViewPrintSettings
+        dayPanel.LoadSettingsFromDayView(dayView, printer)
+        Dim dayCopy As New dbiDayView
+        dayPanel.ApplySettingsToDayView(dayCopy, printer)
+        Assert.Equal("Day", dayCopy.PrintTitle)
+        Assert.Equal({360, 1080, 3}, {dayCopy.PrintTimeStart, dayCopy.PrintTimeEnd, dayCopy.PrintDisplayColumns})
+
+        Dim list As New dbiList With {.PrintPageTitleText = "Report", .PrintPageTitle = True, .PrintPageControl = True, .PrintPageFooterFont = New Font("Arial", 8), .PrintPageSubTitleFont = New Font("Arial", 8), .PrintPageTitleFont = New Font("Arial", 10)}
+        Dim listPanel As New dbiListPrintSettings
+        listPanel.LoadSettingsFromList(list, printer)
+        Dim listCopy As New dbiList
+        listPanel.ApplySettingsToList(listCopy, printer)
+        Assert.Equal("Report", listCopy.PrintPageTitleText)
+        Assert.True(listCopy.PrintPageTitle)
+        Assert.True(listCopy.PrintPageControl)
+    End Sub
+
+End Class
