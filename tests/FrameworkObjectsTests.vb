@@ -10,8 +10,9 @@ Public Class FrameworkObjectsTests
 
     <Fact>
     Public Sub FixedDates_KeepsTheChosenDaysOfEveryFreqthWeek()
-        Dim dates = model.FixedDates(#1/1/2024#, #1/21/2024#, 2, New Byte() {1, 3})
-        Assert.Equal(New Date() {#1/1/2024#, #1/3/2024#, #1/15/2024#, #1/17/2024#}, dates.ToArray())
+        ' Day numbers run from Monday 1 to Sunday 7, as the weekday picker writes them.
+        Dim dates = model.FixedDates(#1/1/2024#, #1/21/2024#, 2, New Byte() {1, 3, 7})
+        Assert.Equal(New Date() {#1/1/2024#, #1/3/2024#, #1/7/2024#, #1/15/2024#, #1/17/2024#, #1/21/2024#}, dates.ToArray())
     End Sub
 
     <Fact>

@@ -36,7 +36,7 @@ Public Module ModelBuilder
         Return closure
     End Function
 
-    ''' <summary>A weekly closure of the dock on the given days (Sunday 0 to Saturday 6).</summary>
+    ''' <summary>A weekly closure of the dock on the given days (Monday 1 to Sunday 7).</summary>
     Public Function NewWeeklyClosure(ByVal model As objSELLEREXObjects, ByVal dock As objLoadingDock, ByVal firstDay As Date, ByVal lastDay As Date, ByVal opens As Date, ByVal closes As Date, ByVal ParamArray days() As Byte) As objRecurrence
         Dim recurrence As New objRecurrence(model)
         recurrence.RecurrenceType = RecurrenceTypes.Weekly

@@ -134,11 +134,11 @@ Public Class FrameworkObjects
 
         ''' <summary>
         ''' Expands a weekly recurrence into dates. It walks forward from startDate in blocks of
-        ''' freq weeks. In each block it keeps the days 0 to 6 whose DayOfWeek number (Sunday 0
-        ''' through Saturday 6) is in SelectedDates and that are not after enddate. Example: freq 2,
-        ''' SelectedDates {1, 3}, Monday start gives the Monday and Wednesday of weeks 1, 3, 5 and
-        ''' so on. Results are midnight values. The list is empty when startDate is not before
-        ''' enddate.
+        ''' freq weeks. In each block it keeps the days 0 to 6 whose day number (Monday 1 through
+        ''' Sunday 7, as RecurrenceDaysOfWeek writes them) is in SelectedDates and that are not after
+        ''' enddate. Example: freq 2, SelectedDates {1, 3}, Monday start gives the Monday and
+        ''' Wednesday of weeks 1, 3, 5 and so on. Results are midnight values. The list is empty
+        ''' when startDate is not before enddate.
         ''' </summary>
         Public Function FixedDates(ByVal startDate As Date, ByVal enddate As Date, ByVal freq As Integer, ByVal SelectedDates() As Byte) As List(Of Date)
             Dim curFixedDates As New List(Of Date)
@@ -153,7 +153,7 @@ Public Class FrameworkObjects
                     ' The cutoff compares full date-times, and each candidate carries startDate's
                     ' time of day. A day is kept only if that time is not later than enddate.
                     ' SelectedDates must not be Nothing.
-                    If SelectedDates.Contains(FirstDate.AddDays(d).DayOfWeek) And FirstDate.AddDays(d) <= enddate Then
+                    If SelectedDates.Contains((FirstDate.AddDays(d).DayOfWeek + 6) Mod 7 + 1) And FirstDate.AddDays(d) <= enddate Then
                         curFixedDates.Add(FirstDate.AddDays(d).Date)
                     End If
                 Next

@@ -7,6 +7,7 @@ Public Class SqliteBackend
 
     Public Shared ReadOnly BaseDate As New Date(1900, 1, 1)
     Private Shared ReadOnly SetOption As New Regex("\bSET\s+(\w+)\s+(ON|OFF)\b\s*;?", RegexOptions.IgnoreCase)
+    Private Shared ReadOnly BinaryLiteral As New Regex("\b0x([0-9A-Fa-f]+)\b")
     Private Shared ReadOnly CommandCodes As New Dictionary(Of String, UShort) From {{"INSERT", &HC3}, {"DELETE", &HC4}, {"UPDATE", &HC5}}
     Private ReadOnly connection As SqliteConnection
     Private ReadOnly declaredColumns As New Dictionary(Of String, Dictionary(Of String, Object()))(StringComparer.OrdinalIgnoreCase)
@@ -17,11 +18,16 @@ Public Class SqliteBackend
         connection = New SqliteConnection("Data Source=" & file)
         connection.Open()
         For Each script In scripts
-            Using command As New SqliteCommand(IO.File.ReadAllText(script), connection)
+            Using command As New SqliteCommand(ToSqlite(IO.File.ReadAllText(script)), connection)
                 command.ExecuteNonQuery()
             End Using
         Next
     End Sub
+
+    ''' <summary>T-SQL's binary literals (0x89AB) in SQLite's form (X'89AB').</summary>
+    Private Shared Function ToSqlite(ByVal sql As String) As String
+        Return BinaryLiteral.Replace(sql, "X'$1'")
+    End Function
 
     ''' <summary>
     ''' A datetime as the database keeps it: text to the millisecond, which maps one to one onto
@@ -82,7 +88,7 @@ Public Class SqliteBackend
     End Sub
 
     Private Sub RunStatement(ByVal statement As String, ByVal values As List(Of KeyValuePair(Of String, Object)), ByVal formatOnly As Boolean, ByVal browse As Boolean, ByVal tokens As TokenWriter, ByVal doneToken As Byte)
-        Using command As New SqliteCommand(statement, connection)
+        Using command As New SqliteCommand(ToSqlite(statement), connection)
             For Each value In values
                 command.Parameters.Add(New SqliteParameter(value.Key, value.Value))
             Next

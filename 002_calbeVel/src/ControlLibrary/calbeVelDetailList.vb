@@ -328,7 +328,7 @@ Public Class calbeVelDetailList
                                             Node.Items.Add(li)
                                         Next
                                         DbiList1.Items.Add(Node)
-                                    Case "System.Collections.Generic.List`1[[System.Guid, mscorlib, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
+                                    Case "System.Collections.Generic.List`1[[System.Guid, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
                                         Dim isLoadingDock As Boolean = True
                                         ' isLoadingDock is always True, so each test reads as
                                         ' "declaring type name contains". objLoadingDockException
@@ -393,7 +393,7 @@ Public Class calbeVelDetailList
                                         End If
                                     ' Dates are shown with ToString, so the format follows the
                                     ' current culture. These items have no Tag.
-                                    Case "System.Collections.Generic.List`1[[System.DateTime, mscorlib, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
+                                    Case "System.Collections.Generic.List`1[[System.DateTime, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
                                         Dim Dates As New List(Of System.DateTime)
                                         Dates = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each LoadingDock As System.DateTime In Dates

@@ -1259,7 +1259,7 @@ Namespace ControlLibrary
             ContextTag.MainObject = MyOrderDetail
             ContextTag.MenuItemObject = MyOrderDetail
 
-            If ShowOrderDetailMaintenance Then menuItem1.DropDownItems.Add("Delete Order Detail").Tag = ContextTag
+            If ShowOrderDetailMaintenance Then menuItem1.DropDownItems.Add("Delete Order Detail", Nothing, OrderDetailDeleteHandler).Tag = ContextTag
             menuCargoType = CType(menuItem1.DropDownItems.Add("Cargo Type"), ToolStripMenuItem)
 
             CargoTypeMenu = New ToolStripComboBox
@@ -1279,7 +1279,7 @@ Namespace ControlLibrary
             ' change.
             AddHandler CargoTypeMenu.ComboBox.SelectedIndexChanged, OrderDetailCargoTypeChangeHandler
 
-            menuItem1.DropDownItems.Add("Order Detail Detail").Tag = ContextTag
+            menuItem1.DropDownItems.Add("Order Detail Detail", Nothing, OrderDetailDetailHandler).Tag = ContextTag
 
             Dim e As New SELLEREXObjectMenuCreatedArgs
             e.ObjectMenu = menuItem1
@@ -1828,7 +1828,7 @@ Namespace ControlLibrary
                     g_EventArgMethod = Dialogs.EventMethods.ObjectMenu_OrderHeaderDelete
                     timerEventSynch.Enabled = True
                 Else
-                    argsEvent.argsWarehouseToDelete.Remove()
+                    argsEvent.argsOrderHeaderToDelete.Remove()
                     l_UpdateDataTimer.Enabled = True
                 End If
             End If

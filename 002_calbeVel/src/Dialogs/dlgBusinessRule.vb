@@ -315,11 +315,13 @@ Public Class dlgBusinessRule
                 oShipmentArgsMove.argShipment.SchedEndTime = oShipmentArgsMove.argOrigEnd
                 oShipmentArgsMove.argDbiTimebar.Start = oShipmentArgsMove.argOrigStart
                 oShipmentArgsMove.argDbiTimebar.End = oShipmentArgsMove.argOrigEnd
-                ' On a move the bar may sit in the target row. It is taken out of
+                ' On a transfer the bar sits in the target row. It is taken out of
                 ' argDbiSchedItemTo and put back into argDbiSchedItem after its times are
                 ' restored, so it reappears in its old row with its old times.
-                oShipmentArgsMove.argDbiSchedItemTo.TimeBars.Remove(oShipmentArgsMove.argDbiTimebar)
-                oShipmentArgsMove.argDbiSchedItem.TimeBars.Add(oShipmentArgsMove.argDbiTimebar)
+                If oShipmentArgsMove.argIsShipmentLoadingDockTransfer Then
+                    oShipmentArgsMove.argDbiSchedItemTo.TimeBars.Remove(oShipmentArgsMove.argDbiTimebar)
+                    oShipmentArgsMove.argDbiSchedItem.TimeBars.Add(oShipmentArgsMove.argDbiTimebar)
+                End If
                 ' argLoadingDock is the dock the shipment is put back on, so the data agrees with
                 ' the row the bar was returned to.
                 oShipmentArgsMove.argShipment.LoadingDockID = oShipmentArgsMove.argLoadingDock.LoadingDockID

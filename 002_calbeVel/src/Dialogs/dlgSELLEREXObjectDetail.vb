@@ -214,8 +214,8 @@ Public Class dlgSELLEREXObjectDetail
             ' Parsed with the current culture. Empty or non-numeric text throws, which aborts the
             ' whole OK handler.
             Case GetType(System.Windows.Forms.MaskedTextBox).ToString
-                'data is a decimal
-                Return CType(ControlToParse.Text, System.Decimal)
+                'data is a double
+                Return CType(ControlToParse.Text, System.Double)
             Case GetType(System.Windows.Forms.ComboBox).ToString
                 ' Nothing when no item is selected, so the property keeps its previous value.
                 Return ControlToParse.SelectedValue
@@ -239,7 +239,7 @@ Public Class dlgSELLEREXObjectDetail
             Case GetType(objOrderHeader).ToString()
                 Me.Text = "Details for Order Header: " + Me.ObjectToDisplay.OrderEntryID.ToString()
             Case GetType(objOrderDetail).ToString()
-                Me.Text = "Details for Order Header: " + Me.SELLEREXObject.GetOrderHeaderFromGUID(Me.ObjectToDisplay).OrderEntryID.ToString() + " LineNumber: " + Me.ObjectToDisplay.LineNumber.ToString()
+                Me.Text = "Details for Order Header: " + Me.SELLEREXObject.GetOrderHeaderFromGUID(Me.ObjectToDisplay.OrderID).OrderEntryID.ToString() + " LineNumber: " + Me.ObjectToDisplay.LineNumber.ToString()
             Case GetType(objCargoType).ToString()
                 Me.Text = "Details for Cargo Type: " + Me.ObjectToDisplay.Description
             Case GetType(objLoadingDockException).ToString()

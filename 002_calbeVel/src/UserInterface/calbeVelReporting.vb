@@ -507,7 +507,7 @@ Public Class calbeVelReporting
                     ' Let each line in the group be built one at a time
                     ' First Shipment Line
                     Dim singleShipmentLine As New dbiNodeItem
-                    ' Unit Weight is shown through CType to Long, which rounds to a whole number
+                    ' Unit Weight is shown through Val and CLng, which rounds to a whole number
                     ' with ties going to even, so 12.5 shows as 12. Total uses Val and keeps
                     ' fractions, so 4 x 12.5 shows 50. The format "###,###,##0.##" gives at least
                     ' one integer digit and up to two decimals, for example 1234.567 as 1,234.57,
@@ -517,7 +517,7 @@ Public Class calbeVelReporting
                                            & Me.ColumnDelimiter & "Item Description" _
                                            & Me.ColumnDelimiter & .Quantity.ToString("###,###,##0.##") _
                                            & Me.ColumnDelimiter & .UnitOfMeasure _
-                                           & Me.ColumnDelimiter & CType(.UnitWeight, Long).ToString("###,###,##0.##") _
+                                           & Me.ColumnDelimiter & CLng(Val(.UnitWeight)).ToString("###,###,##0.##") _
                                            & Me.ColumnDelimiter & (.Quantity * Val(.UnitWeight)).ToString("###,###,##0.##")
                     Me.ReportLines.Add(singleShipmentLine)
                     ' This counts once per order-detail row, not once per distinct shipment, so a
