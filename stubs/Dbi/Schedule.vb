@@ -34,7 +34,7 @@ Namespace Dbi.WinControl.Schedule
         Public Property RulerAlign As enumRulerAlign
         Public Property LineMinSize As Integer
         Public Property LineMaxSize As Integer
-        Public Property TimeType As enumTimeType = enumTimeType.DAY
+        Public Property TimeType As enumTimeType = enumTimeType.TIME
         Public Property RulerDivisions As Integer = 1
         Public Property YearFormat As enumYearFormat
     End Class
