@@ -10,7 +10,7 @@ Public Class MainForm
     Public Const DefaultConnectionString As String = "Data Source=127.0.0.1,14330;Initial Catalog=calbeVel;User ID=calbeVel;Password=calbeVel;Encrypt=False"
     Public Model As objSELLEREXObjects
     Public Rules As BusinessRuleObjects
-    Public ReadOnly Schedule As New calbeVelSchedule With {.Dock = DockStyle.Fill}
+    Public ReadOnly Schedule As New calbeVelSchedule With {.Dock = DockStyle.Fill, .TipsOnTimebarOver = True, .TipsOnTitleOver = True}
     Public ReadOnly DayView As New calbeVelDayView With {.Dock = DockStyle.Fill}
     Public ReadOnly Tree As New calbeVelObjectTree With {.Dock = DockStyle.Left, .Width = 320}
     Public ReadOnly DetailList As New calbeVelDetailList With {.Dock = DockStyle.Fill}

@@ -74,4 +74,59 @@ Public Class ExampleTests
         PumpUntil(Function() Saved("Solvents pickup") Is Nothing, "the removal was not saved")
     End Sub
 
+    <Fact>
+    Public Sub Schedule_ShowsTipsAndTheObjectMenuFiltersByCargoAndScrollsToAShipment()
+        Dim bars = Inner(Of dbiSchedule)(form.Schedule, "dbiScheduleMain")
+        bars.Items(0).Expand()
+        Dim overColdChain = At(bars, 1, Monday.AddHours(8.5))
+        Mouse(bars, "MouseMove", overColdChain)
+        Assert.Contains(Application.OpenForms.OfType(Of Form), Function(f) f.Visible AndAlso f.GetType().Name = "TipWindow")
+
+        Mouse(bars, "MouseClick", overColdChain, MouseButtons.Right)
+        Dim menu = form.Schedule.dbiSchedContextMenu
+        Assert.Contains(menu.Items.OfType(Of ToolStripItem), Function(i) i.Text = "Shipment: Cold chain truck")
+        menu.Items.OfType(Of ToolStripItem).Single(Function(i) i.Text.StartsWith("Filter by: Cold chain truck")).PerformClick()
+        menu.Close()
+        Assert.StartsWith("Cargo Filter", bars.TitleText)
+
+        Dim pallets = Saved("Pallet return")
+        form.Schedule.ScrollToShipment(pallets.ShipmentID)
+        Assert.True(bars.Items(1).IsExpanded)
+        Assert.True(bars.SchedScrollValue > 0)
+    End Sub
+
+    ''' <summary>Where a time falls in a column of the day view, from the stand-in's layout: a 22 pixel title, 36 pixel headings and the all-day band above slots of 20 pixels.</summary>
+    Private Function At(ByVal day As Dbi.WinControl.DayView.dbiDayView, ByVal column As Integer, ByVal hours As Double) As Point
+        Dim columns = Math.Max(day.Locations.Count, day.ColumnTypes.Count)
+        Dim width = Math.Max(100, (day.Width - day.TimeWidth) \ columns)
+        Return New Point(day.TimeWidth + column * width + width \ 2, 58 + day.AllDayHeight + CInt((hours * 60 - day.TimeStart) * 20 / day.TimeIncrement) + 2)
+    End Function
+
+    <Fact>
+    Public Sub DayView_ShowsAWarehouseDayAndADockOverDatesAddsAndChangesAppointmentsAndPrints()
+        CType(form.Controls(0), TabControl).SelectedIndex = 1
+        Pump(100)
+        Dim day = Inner(Of Dbi.WinControl.DayView.dbiDayView)(form.DayView, "DbiDayView1")
+        Assert.Equal(5, day.Locations.Count)
+        Assert.Equal({"Inbound: Cold chain truck", "Inbound: Fish delivery", "Inbound: Flour delivery", "Outbound: Solvents pickup"}, day.Appointments.Select(Function(a) a.Text).OrderBy(Function(t) t))
+        Assert.Equal("Lunch break", day.CustomAreas.Single().Tag.Description)
+
+        ' Drawn on North Dock 3 (the third column), then Fish moved an hour later on South Dock 1.
+        Drag(day, At(day, 2, 10), At(day, 2, 11))
+        PumpUntil(Function() server.LoadedModel().GetLoadingDockFromGUID(New Guid(day.Locations(2).EntryID)).Shipments.Any(Function(s) s.SchedStartTime = Monday.AddHours(10)), "the drawn shipment was not saved")
+        Drag(day, At(day, 3, 7.5), At(day, 3, 8.5))
+        PumpUntil(Function() Saved("Fish delivery").SchedStartTime = Monday.AddHours(8), "the moved shipment was not saved")
+
+        Mouse(day, "MouseClick", At(day, 0, 8.5), MouseButtons.Right)
+        Assert.Equal("Shipment: Cold chain truck", form.DayView.dbiDayViewContextMenu.Items(0).Text)
+        form.DayView.dbiDayViewContextMenu.Close()
+
+        Answer(Of dlgDayViewPrintSettings)("OK_Button", Sub() Inner(Of Button)(form.DayView, "ButtonPrint").PerformClick())
+        Answer(Of PrintPreviewDialog)(Sub(preview) preview.Close(), Sub() Answer(Of dlgDayViewPrintSettings)("OK_Button", Sub() Inner(Of Button)(form.DayView, "ButtonPrintPreview").PerformClick()))
+
+        form.DayView.SetLoadingDockDetails(form.Model, form.ChosenDock(), Monday, Monday.AddDays(2), form.Rules)
+        Assert.Equal(3, day.ColumnTypes.Count)
+        Assert.Equal({"Cold chain truck", "Ice cream dispatch"}, day.Appointments.Select(Function(a) a.Text).OrderBy(Function(t) t))
+    End Sub
+
 End Class

@@ -39,6 +39,11 @@ Public Module UiDriver
 
     ''' <summary>Runs the action and clicks the named button of the next dialog of type T that opens.</summary>
     Public Function Answer(Of T As Form)(ByVal buttonName As String, ByVal action As Action) As T
+        Return Answer(Of T)(Sub(dialog) Inner(Of Button)(dialog, buttonName).PerformClick(), action)
+    End Function
+
+    ''' <summary>Runs the action and answers the next dialog of type T that opens.</summary>
+    Public Function Answer(Of T As Form)(ByVal respond As Action(Of T), ByVal action As Action) As T
         Dim answered As T = Nothing
         Dim watcher As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler watcher.Tick,
@@ -47,7 +52,7 @@ Public Module UiDriver
                 If dialog Is Nothing Then Return
                 watcher.Stop()
                 answered = dialog
-                Inner(Of Button)(dialog, buttonName).PerformClick()
+                respond(dialog)
             End Sub
         watcher.Start()
         action()
