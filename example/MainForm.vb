@@ -17,6 +17,7 @@ Public Class MainForm
     Public ReadOnly Report As New calbeVelReport With {.Dock = DockStyle.Fill}
     Public ReadOnly ReportDate As New DateTimePicker With {.Format = DateTimePickerFormat.Short, .Width = 120}
     Public ReadOnly ReportChoice As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 260}
+    Public ReadOnly WarehouseChoice As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 160}
     Public ReadOnly DockChoice As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 200}
 
     Public Sub New(ByVal connectionString As String)
@@ -63,6 +64,8 @@ Public Class MainForm
         Dim showReport As New Button With {.Text = "Show report", .AutoSize = True}
         ReportChoice.Items.AddRange({"Daily shipments by warehouse", "Daily sign-in sheet", "Projected inbound shipments"})
         ReportChoice.SelectedIndex = 0
+        WarehouseChoice.Items.AddRange(Model.Warehouses.Select(Function(w) w.Description).ToArray())
+        WarehouseChoice.SelectedIndex = 0
         ReportDate.Value = Model.LoadDateStart.Date
         AddHandler showReport.Click, Sub() LoadReport()
         AddHandler Report.reportLineDblClick, Sub(sender, e) If e.NodeTagObject IsNot Nothing Then ShowDetail(e.NodeTagObject)
@@ -71,7 +74,7 @@ Public Class MainForm
         tabs.TabPages.Add(Page("Schedule", Schedule))
         tabs.TabPages.Add(Page("Day view", DayView, Bar(warehouseDay, DockChoice, dockDates)))
         tabs.TabPages.Add(Page("Tree and details", DetailList, Tree))
-        tabs.TabPages.Add(Page("Reports", Report, Bar(ReportDate, ReportChoice, showReport)))
+        tabs.TabPages.Add(Page("Reports", Report, Bar(ReportDate, ReportChoice, WarehouseChoice, showReport)))
         Controls.Add(tabs)
     End Sub
 
@@ -141,6 +144,7 @@ Public Class MainForm
                 chosen = New UserInterface.calbeVelReporting.reportDailyShipmentsByWarehouse(Model)
             Case 1
                 chosen = New UserInterface.calbeVelReporting.reportDailySignInSheet(Model)
+                chosen.Criteria = Model.Warehouses(WarehouseChoice.SelectedIndex).WarehouseID.ToString()
             Case Else
                 chosen = New UserInterface.calbeVelReporting.reportProjectedInboundShipments(Model)
         End Select

@@ -129,4 +129,108 @@ Public Class ExampleTests
         Assert.Equal({"Cold chain truck", "Ice cream dispatch"}, day.Appointments.Select(Function(a) a.Text).OrderBy(Function(t) t))
     End Sub
 
+    Private Function Item(ByVal items As ToolStripItemCollection, ByVal ParamArray path() As String) As ToolStripItem
+        Dim found = items.OfType(Of ToolStripItem).First(Function(i) i.Text = path(0))
+        Return If(path.Length = 1, found, Item(CType(found, ToolStripMenuItem).DropDownItems, path.Skip(1).ToArray()))
+    End Function
+
+    ''' <summary>Opens the schedule's object menu on a model object and clicks the item at the path.</summary>
+    Private Sub Choose(ByVal target As Object, ByVal ParamArray path() As String)
+        form.Schedule.dbiSchedContextMenu.BuildMenu(target)
+        Item(form.Schedule.dbiSchedContextMenu.Items, path).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ObjectMenu_TransfersDeletesChangesCargoLinksClosuresAndAddsChildren()
+        Dim model = form.Model
+        Dim flour = model.Warehouses(0).LoadingDocks(1).Shipments.First(Function(s) s.Description = "Flour delivery")
+        Choose(flour, "Shipment: Flour delivery", "Transfer Shipment To:", "North", "North Dock 3")
+        PumpUntil(Function() DockOf(Saved("Flour delivery")) = "North Dock 3", "the transfer was not saved")
+
+        Choose(flour.OrderHeaders(0).OrderDetails(0), "Order Detail: 1", "Delete Order Detail")
+        PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 0, "the order line was not deleted")
+        Choose(flour, "Shipment: Flour delivery", "Add Order Header")
+        PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Count = 2, "the order header was not added")
+
+        Dim dock2 = model.Warehouses(0).LoadingDocks(1)
+        Choose(dock2, "LoadingDock: North Dock 2", "Accepted Cargo Types", "Frozen")
+        PumpUntil(Function() server.LoadedModel().GetLoadingDockFromGUID(dock2.LoadingDockID).CargoTypes.Count = 2, "the cargo type was not added")
+
+        Dim closure = model.LoadingDockExceptions.Single()
+        Choose(closure, "Loading Dock Exception: Door repair", "Add UnAffected Loading Dock", "North", "North Dock 1")
+        Choose(closure, "Loading Dock Exception: Door repair", "Remove Affected Loading Dock", "North", "North Dock 2")
+        PumpUntil(Function() server.LoadedModel().LoadingDockExceptions.Single().LoadingDocks.SequenceEqual({model.Warehouses(0).LoadingDocks(0).LoadingDockID}), "the closure's docks were not saved")
+        Dim lunch = model.Recurrences.Single()
+        Choose(lunch, "Recurring Loading Dock Exception: Lunch break", "Add UnAffected Loading Dock", "South", "South Dock 1")
+        PumpUntil(Function() server.LoadedModel().Recurrences.Single().RecurringObjects.Count = 2, "the recurring closure's dock was not saved")
+
+        Dim detail = Answer(Of dlgSELLEREXObjectDetail)("Cancel_Button", Sub() Choose(flour, "Shipment: Flour delivery", "Shipment Detail"))
+        Assert.Equal("Details for Shipment: Flour delivery", detail.Text)
+    End Sub
+
+    Private Function Field(Of T As Control)(ByVal dialog As Form, ByVal propertyName As String) As T
+        Return Inner(Of Control)(dialog, "CalbeVelObjectDetailMain").Controls.OfType(Of T).Single(Function(c) c.Tag IsNot Nothing AndAlso c.Tag.LabelString = propertyName)
+    End Function
+
+    <Fact>
+    Public Sub ObjectDetail_ShowsEditsAndSavesAShipmentAndAnOrderLine()
+        Dim flour = form.Model.Warehouses(0).LoadingDocks(1).Shipments.First(Function(s) s.Description = "Flour delivery")
+        Answer(Of dlgSELLEREXObjectDetail)(
+            Sub(dialog)
+                Field(Of TextBox)(dialog, "Description").Text = "Flour, late"
+                Inner(Of Button)(dialog, "OK_Button").PerformClick()
+            End Sub, Sub() form.ShowDetail(flour))
+        Assert.Equal("North Dock 2", DockOf(Saved("Flour, late")))
+
+        Dim line = flour.OrderHeaders(0).OrderDetails(0)
+        Dim shown = Answer(Of dlgSELLEREXObjectDetail)(
+            Sub(dialog)
+                Field(Of MaskedTextBox)(dialog, "Quantity").Text = "000012.500"
+                Inner(Of Button)(dialog, "OK_Button").PerformClick()
+            End Sub, Sub() form.ShowDetail(line))
+        Assert.Equal("Details for Order Header: PO-1003 LineNumber: 1", shown.Text)
+        Assert.Equal(12.5, line.Quantity)
+        Assert.Equal(12.5, Saved("Flour, late").OrderHeaders(0).OrderDetails(0).Quantity)
+    End Sub
+
+    <Fact>
+    Public Sub TreeAndDetailList_ShowLevelsFollowClicksAndBreadcrumbs()
+        Dim tree = Inner(Of Dbi.WinControl.List.dbiList)(form.Tree, "dbiListTree")
+        Assert.Equal({"North | Quay Road 1", "South | Harbour Lane 7"}, tree.Items.Select(Function(i) i.Text))
+        Dim north = tree.Items(0)
+        Assert.Equal(3, north.Items.Count)
+        Assert.NotEmpty(north.Items(0).Items)
+
+        Dim details = Inner(Of Dbi.WinControl.List.dbiList)(form.DetailList, "DbiList1")
+        Dim rootTitle = details.TitleText
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(north, MouseButtons.Left))
+        Assert.NotEqual(rootTitle, details.TitleText)
+        Dim dockNode = details.Items.SelectMany(Function(i) i.Items.Concat({i})).First(Function(i) TypeOf i.Tag Is objLoadingDock)
+        Raise(details, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(dockNode, MouseButtons.Left))
+        Assert.Contains("North Dock", details.TitleText)
+        Dim crumbs = Enumerable.Range(1, 7).Select(Function(n) Inner(Of LinkLabel)(form.DetailList, "LinkLevel" & n)).Where(Function(l) l.Text <> "").ToList()
+        Assert.Equal(3, crumbs.Count)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(crumbs(0), {New LinkLabelLinkClickedEventArgs(crumbs(0).Links(0))})
+        Assert.Equal(rootTitle, details.TitleText)
+    End Sub
+
+    <Fact>
+    Public Sub Reports_ListTheSeedDayAndOpenALineOnDoubleClick()
+        Dim lines = Inner(Of Dbi.WinControl.List.dbiList)(form.Report, "DbiList1")
+        ' Tuesday's pallet return has no unit weight.
+        form.ReportDate.Value = Monday.AddDays(1)
+        form.ReportChoice.SelectedIndex = 2
+        form.LoadReport()
+        Assert.Contains(lines.Items, Function(i) i.Text.Contains("Dry"))
+        form.ReportDate.Value = Monday
+        form.ReportChoice.SelectedIndex = 1
+        form.LoadReport()
+        Assert.Equal({"North Dock 1", "North Dock 2", "North Dock 3"}, lines.Items.Select(Function(i) i.Text.Split(";"c)(3)))
+        form.ReportChoice.SelectedIndex = 0
+        form.LoadReport()
+        Dim fish = lines.Items.First(Function(i) TypeOf i.Tag Is objShipment AndAlso i.Tag.Description = "Fish delivery")
+        Dim detail = Answer(Of dlgSELLEREXObjectDetail)("Cancel_Button", Sub() Raise(lines, "NodeDoubleClick", New Dbi.WinControl.NodeDoubleClickEventArgs(fish, MouseButtons.Left)))
+        Assert.Equal("Details for Shipment: Fish delivery", detail.Text)
+    End Sub
+
 End Class

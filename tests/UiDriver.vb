@@ -61,4 +61,10 @@ Public Module UiDriver
         Return answered
     End Function
 
+    ''' <summary>Raises a control's event as its gesture would, for lists whose rows have no public bounds.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal eventName As String, ByVal args As EventArgs)
+        Dim handlers = CType(target.GetType().GetField(eventName & "Event", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target), [Delegate])
+        handlers.DynamicInvoke(target, args)
+    End Sub
+
 End Module
