@@ -288,7 +288,7 @@ Namespace Dbi.WinControl.DayView
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim g = e.Graphics
-            g.Clear(ViewBackColor)
+            g.Clear(If(ViewBackColor.IsEmpty, BackColor, ViewBackColor))
             Dim columns = Me.Columns()
             Using title As New SolidBrush(TitleBackColor), header As New SolidBrush(HeaderBackColor), time As New SolidBrush(TimeBackColor), allDay As New SolidBrush(AllDayBackColor), hourLine As New Pen(HourLineColor), separator As New Pen(ColumnSepColor)
                 g.FillRectangle(title, 0, 0, Width, TitleHeight)
