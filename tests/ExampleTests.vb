@@ -56,6 +56,12 @@ Public Class ExampleTests
         Dim drawn = server.LoadedModel().GetLoadingDockFromGUID(CType(north.Items(2).Tag, objLoadingDock).LoadingDockID).Shipments.Single(Function(s) s.SchedStartTime = Monday.AddHours(10))
         Assert.Equal(Monday.AddHours(12), drawn.SchedEndTime)
 
+        ' The cold chain truck dragged along its own row to Tuesday 10:00 clashes with the ice
+        ' cream dispatch; Cancel puts it back.
+        Answer(Of dlgBusinessRule)("Cancel_Button", Sub() Drag(bars, At(bars, 1, Monday.AddHours(8.5)), At(bars, 1, Monday.AddHours(34.5))))
+        Assert.Equal(Monday.AddHours(8), Saved("Cold chain truck").SchedStartTime)
+        Assert.Equal(Monday.AddHours(8), CType(north.Items(0), dbiScheduleItem).TimeBars.Single(Function(b) b.Text = "Cold chain truck").Start)
+
         ' Flour (Dock 2, 09:00-10:00) dragged an hour earlier onto Dock 1 clashes with the cold
         ' chain truck: Cancel on the rule dialog puts it back, OK keeps the move.
         Answer(Of dlgBusinessRule)("Cancel_Button", Sub() Drag(bars, At(bars, 2, Monday.AddHours(9.5)), At(bars, 1, Monday.AddHours(8.5))))
@@ -207,7 +213,8 @@ Public Class ExampleTests
         Assert.NotEqual(rootTitle, details.TitleText)
         Dim dockNode = details.Items.SelectMany(Function(i) i.Items.Concat({i})).First(Function(i) TypeOf i.Tag Is objLoadingDock)
         Raise(details, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(dockNode, MouseButtons.Left))
-        Assert.Contains("North Dock", details.TitleText)
+        Assert.Contains("North Dock 1", details.TitleText)
+        Assert.Contains(details.Items.SelectMany(Function(i) i.Items), Function(c) TypeOf c.Tag Is objCargoType AndAlso c.Text = "Frozen")
         Dim crumbs = Enumerable.Range(1, 7).Select(Function(n) Inner(Of LinkLabel)(form.DetailList, "LinkLevel" & n)).Where(Function(l) l.Text <> "").ToList()
         Assert.Equal(3, crumbs.Count)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(crumbs(0), {New LinkLabelLinkClickedEventArgs(crumbs(0).Links(0))})
