@@ -27,12 +27,6 @@ Namespace Dbi.WinControl.Tips
         Public Property ImageOnly As Boolean
         Private window As TipWindow
 
-        Public ReadOnly Property Visible As Boolean
-            Get
-                Return window IsNot Nothing AndAlso window.Visible
-            End Get
-        End Property
-
         Public Sub Show(ByVal tip As Dbi.PIM.dbiTipsObject)
             If window Is Nothing Then window = New TipWindow
             window.Tip = tip
