@@ -60,24 +60,34 @@ Public Class BusinessRulesTests
     End Sub
 
     <Fact>
-    Public Sub TestLoadingDockExceptionConflict_ListsTheShipmentsTheClosureHits()
-        Dim hit = NewShipment(model, docks(0), At(wednesday, 8.5), At(wednesday, 9))
-        NewShipment(model, docks(0), At(wednesday, 11), At(wednesday, 12))
-        Dim closure = NewClosure(model, docks(0), At(wednesday, 8), At(wednesday, 10))
+    Public Sub ConflictChecks_BuildEachOccurrenceFromTheClosuresDatesTimeOfDayAndSpan()
+        ' Daily 08:30-09:30 up to Wednesday 05:00: Wednesday is still one of its days.
+        Dim daily = NewRecurrence(docks(0), RecurrenceTypes.Daily, At(#1/1/2024#, 8.5), At(wednesday, 5), At(#1/1/2024#, 8.5), At(#1/1/2024#, 9.5))
+        Dim lateHalf = NewShipment(model, docks(0), At(wednesday, 9), At(wednesday, 9.5))
+        Dim beforeIt = NewShipment(model, docks(0), At(#1/2/2024#, 8), At(#1/2/2024#, 8 + 40 / 60))
+        Assert.Equal(New objRecurrence() {daily}, SupportObjects.testShipmentConflict(lateHalf).recurringExceptionConflicts.ToArray())
+        Assert.Empty(SupportObjects.testShipmentConflict(beforeIt).recurringExceptionConflicts)
 
-        Dim found = SupportObjects.testLoadingDockExceptionConflict(closure, New List(Of objLoadingDock) From {docks(0)})
-        Assert.Equal(New objShipment() {hit}, found.conflictingShipments.ToArray())
+        ' Monthly on the 15th up to 10 April gives no 15 April.
+        NewRecurrence(docks(1), RecurrenceTypes.Monthly, At(#1/15/2024#, 6), #4/10/2024#, At(#1/15/2024#, 6), At(#1/15/2024#, 7))
+        Assert.Empty(SupportObjects.testShipmentConflict(NewShipment(model, docks(1), At(#4/15/2024#, 6), At(#4/15/2024#, 7))).recurringExceptionConflicts)
+
+        ' A custom closure on Wednesday night, 22:00 to 02:00.
+        Dim overnight = NewRecurrence(docks(2), RecurrenceTypes.Custom, wednesday, wednesday, At(wednesday, 22), At(wednesday, 26))
+        overnight.CustomDates.Add(wednesday)
+        Dim night = NewShipment(model, docks(2), At(wednesday, 23), At(wednesday, 25))
+        Dim daytime = NewShipment(model, docks(2), At(wednesday, 10), At(wednesday, 11))
+        Assert.Equal(New objRecurrence() {overnight}, SupportObjects.testShipmentConflict(night).recurringExceptionConflicts.ToArray())
+        Assert.Empty(SupportObjects.testShipmentConflict(daytime).recurringExceptionConflicts)
+        Dim hits As SupportObjects.LoadingDockExceptionConflicts = Check(overnight).OptionalReturns("Conflicting Shipments ON Exception")
+        Assert.Equal(New objShipment() {night}, hits.conflictingShipments.ToArray())
     End Sub
 
-    <Fact>
-    Public Sub TestRecurringLoadingDockExceptionConflict_ChecksEveryOccurrence()
-        Dim hit = NewShipment(model, docks(0), At(#1/10/2024#, 8.5), At(#1/10/2024#, 9.5))
-        NewShipment(model, docks(0), At(#1/11/2024#, 8.5), At(#1/11/2024#, 9.5))
-        Dim weekly = NewWeeklyClosure(model, docks(0), #1/1/2024#, #1/31/2024#, At(#1/1/2024#, 8), At(#1/1/2024#, 10), 3)
-
-        Dim found = SupportObjects.testRecurringLoadingDockExceptionConflict(weekly, New List(Of objLoadingDock) From {docks(0)})
-        Assert.Equal(New objShipment() {hit}, found.conflictingShipments.ToArray())
-    End Sub
+    Private Function NewRecurrence(ByVal dock As objLoadingDock, ByVal kind As RecurrenceTypes, ByVal firstDay As Date, ByVal lastDay As Date, ByVal opens As Date, ByVal closes As Date) As objRecurrence
+        Dim recurrence = NewWeeklyClosure(model, dock, firstDay, lastDay, opens, closes)
+        recurrence.RecurrenceType = kind
+        Return recurrence
+    End Function
 
     <Fact>
     Public Sub TimeOverlap_AllowsTheToleranceAtEitherEdgeOfTheSecondWindow()
@@ -132,6 +142,10 @@ Public Class BusinessRulesTests
         Assert.Equal(ResponseLevel.Fatal, response.Level)
         Assert.Equal({"Break Out Docks Rule:  Unable to find suitable break out docks!"}, response.Responses)
         Assert.False(response.OptionalReturns.ContainsKey("DocksFound"))
+
+        ' A conflict found by a later rule does not lower the Fatal.
+        NewShipment(model, docks(1), At(wednesday, 8), At(wednesday, 9))
+        Assert.Equal(ResponseLevel.Fatal, Check(shipment).Level)
     End Sub
 
     <Fact>

@@ -131,6 +131,7 @@ Public Class DataLayerTests
         closure.Remove(model)
         weekly.Remove(model)
         frozen.Remove()
+        Assert.Empty(model.CargoTypes)
         loaded = Reloaded()
         Assert.Empty(loaded.Warehouses.Single().LoadingDocks.Single().Shipments)
         Assert.Empty(loaded.LoadingDockExceptions)
@@ -140,6 +141,57 @@ Public Class DataLayerTests
         dock.Remove(north)
         north.Remove()
         Assert.Empty(Reloaded().Warehouses)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingADockOrAWarehouse_TakesItsDocksOffTheClosures()
+        Dim second As New objLoadingDock(model)
+        second.WarehouseID = north.WarehouseID
+        second.AddNew(north)
+        closure.AddLoadingDock(second.LoadingDockID)
+        weekly.AddRecurrenceObject(second.LoadingDockID)
+        dock.Remove(north)
+        ' The closure falls on Thursday the 4th, the weekly one on Friday the 5th.
+        Assert.Equal({second, second}, model.GetGenericExceptions(#1/4/2024#, #1/5/2024#).Select(Function(g) g.objLoadingDock))
+        Assert.Equal(2, Reloaded().GetGenericExceptions(#1/4/2024#, #1/5/2024#).Count)
+
+        north.Remove()
+        Assert.Empty(model.GetGenericExceptions(#1/4/2024#, #1/5/2024#))
+        Dim loaded = Reloaded()
+        Assert.Empty(loaded.GetGenericExceptions(#1/4/2024#, #1/5/2024#))
+        Assert.Empty(loaded.LoadingDockExceptions.Single().LoadingDocks)
+    End Sub
+
+    <Fact>
+    Public Sub StandardLoading_OfAnEmptyDatabase_LetsEachKindOfObjectBeAdded()
+        Using empty As New StandInServer()
+            Dim standard = empty.LoadedModel(Databinding.DataBindingMethods.Standard)
+            Dim cargo As New objCargoType(standard)
+            cargo.Description = "Dry"
+            cargo.AddNew()
+            Dim south As New objWarehouse(standard)
+            south.AddNew()
+            standard.Warehouses.Add(south)
+            Dim bay As New objLoadingDock(standard)
+            bay.WarehouseID = south.WarehouseID
+            bay.AddNew(south)
+            bay.AddCargoType(cargo.CargoID)
+            Dim truck As New objShipment(standard)
+            truck.LoadingDockID = bay.LoadingDockID
+            truck.SchedStartTime = #1/3/2024 8:00:00 AM#
+            truck.SchedEndTime = #1/3/2024 9:00:00 AM#
+            truck.AddNew(bay)
+            Dim po As New objOrderHeader(standard)
+            po.ShipmentID = truck.ShipmentID
+            po.AddNew(truck)
+            Dim poLine As New objOrderDetail(standard)
+            poLine.OrderID = po.OrderID
+            poLine.AddNew(po)
+
+            Dim loadedDock = empty.LoadedModel().Warehouses.Single().LoadingDocks.Single()
+            Assert.Equal({cargo.CargoID}, loadedDock.CargoTypes)
+            Assert.Equal(poLine.OrderDetailID, loadedDock.Shipments.Single().OrderHeaders.Single().OrderDetails.Single().OrderDetailID)
+        End Using
     End Sub
 
     <Fact>

@@ -1,3 +1,4 @@
+Imports calbeVel.ControlLibrary
 Imports calbeVel.Dialogs
 Imports calbeVelExample
 Imports Dbi.WinControl.Schedule
@@ -197,6 +198,18 @@ Public Class ExampleTests
         Assert.Equal("Details for Order Header: PO-1003 LineNumber: 1", shown.Text)
         Assert.Equal(12.5, line.Quantity)
         Assert.Equal(12.5, Saved("Flour, late").OrderHeaders(0).OrderDetails(0).Quantity)
+    End Sub
+
+    <Fact>
+    Public Sub ObjectDetail_PutsAClosureBackWhenTheRuleDialogIsCancelled()
+        ' Running Door repair on North Dock 2 to 14:00 would close it over the sugar delivery.
+        Dim closure = form.Model.LoadingDockExceptions.Single()
+        Answer(Of dlgSELLEREXObjectDetail)(
+            Sub(dialog)
+                Field(Of zalvevikDateTime)(dialog, "EndDate").Value = Monday.AddHours(38)
+                Answer(Of dlgBusinessRule)("Cancel_Button", Sub() Inner(Of Button)(dialog, "OK_Button").PerformClick())
+            End Sub, Sub() form.ShowDetail(closure))
+        Assert.Equal(Monday.AddHours(32), closure.EndDate)
     End Sub
 
     <Fact>

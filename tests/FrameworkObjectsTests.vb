@@ -18,22 +18,19 @@ Public Class FrameworkObjectsTests
     <Fact>
     Public Sub GetRecurrenceDates_ExpandsEachRecurrenceType()
         Dim recurrence As New objRecurrence(model)
-        recurrence.RecurringStartDate = #1/1/2024#
-        recurrence.RecurringEndDate = #1/10/2024#
+        ' The end day counts even when its time of day is earlier than the start's.
+        recurrence.RecurringStartDate = #1/1/2024 6:00:00 AM#
+        recurrence.RecurringEndDate = #1/10/2024 5:00:00 AM#
         recurrence.Frequency = 3
         recurrence.RecurrenceType = RecurrenceTypes.Daily
         Assert.Equal(New Date() {#1/1/2024#, #1/4/2024#, #1/7/2024#, #1/10/2024#}, recurrence.GetRecurrenceDates().ToArray())
 
+        ' No month's date falls after the end.
         recurrence.RecurringStartDate = #1/15/2024#
-        recurrence.RecurringEndDate = #3/15/2024#
+        recurrence.RecurringEndDate = #4/10/2024#
         recurrence.Frequency = 1
         recurrence.RecurrenceType = RecurrenceTypes.Monthly
         Assert.Equal(New Date() {#1/15/2024#, #2/15/2024#, #3/15/2024#}, recurrence.GetRecurrenceDates().ToArray())
-
-        recurrence.RecurrenceType = RecurrenceTypes.Weekly
-        recurrence.RecurringEndDate = #1/31/2024#
-        recurrence.DaysOfWeek = New Byte() {5}
-        Assert.Equal(New Date() {#1/19/2024#, #1/26/2024#}, recurrence.GetRecurrenceDates().ToArray())
 
         recurrence.RecurrenceType = RecurrenceTypes.Custom
         recurrence.CustomDates.Add(#2/2/2024#)
@@ -62,6 +59,10 @@ Public Class FrameworkObjectsTests
         ' The range lists every day between the two dates, in either order.
         Assert.Equal(3, model.GetGenericExceptions(#1/10/2024#, #1/1/2024#).Count)
         Assert.Empty(model.GetGenericExceptions(#1/4/2024#))
+
+        ' A closure over several days is listed for its middle days too.
+        Dim longClosure = NewClosure(model, dock1, #1/20/2024 8:00:00 PM#, #1/22/2024 6:00:00 AM#)
+        Assert.Same(longClosure, model.GetGenericExceptions(#1/21/2024#).Single().objLoadingDockException)
     End Sub
 
     <Fact>

@@ -193,6 +193,10 @@ Partial Public Class Databinding
 
             Next
 
+            ' A child adapter and its table's columns are made in its parent's loop. Where a loop
+            ' had no row, they are made once here from a parent that has none.
+            If dataadapterLoadingDocks Is Nothing Then LoadStandardLoadingDocksSQL(New FrameworkObjects.objWarehouse(SELLEREXObjects))
+
             Try
 
                 ' Runs only after every warehouse has loaded. Its error is wrapped twice, first
@@ -281,6 +285,14 @@ Partial Public Class Databinding
 
             Next
 
+            If dataadapterShipments Is Nothing Then LoadStandardShipmentsSQL(New FrameworkObjects.objLoadingDock(SELLEREXObjects))
+            If dataadapterLoadingDockCargoKeys Is Nothing Then
+                dataadapterLoadingDockCargoKeys = New SqlClient.SqlDataAdapter("SELECT * FROM LoadingDockCargoKeys WHERE 1 = 0", ConnectionString)
+                Dim sqltemp2 As New SqlClient.SqlCommandBuilder(dataadapterLoadingDockCargoKeys)
+                dataadapterLoadingDockCargoKeys.MissingSchemaAction = MissingSchemaAction.AddWithKey
+                dataadapterLoadingDockCargoKeys.Fill(datatableLoadingDockCargoKeys)
+            End If
+
         Catch ex As Exception
 
             Throw New Exception("Error in Loading Dock Load", ex)
@@ -321,6 +333,8 @@ Partial Public Class Databinding
                 LoadingDock.Shipments.Add(shipment)
 
             Next
+
+            If dataadapterOrderHeaders Is Nothing Then LoadStandardOrderHeaderSQL(New FrameworkObjects.objShipment(SELLEREXObjects))
 
         Catch ex As Exception
 
@@ -363,6 +377,8 @@ Partial Public Class Databinding
                 Shipment.OrderHeaders.Add(orderheader)
 
             Next
+
+            If dataadapterOrderDetails Is Nothing Then LoadStandardOrderDetailSQL(New FrameworkObjects.objOrderHeader(SELLEREXObjects))
 
         Catch ex As Exception
 

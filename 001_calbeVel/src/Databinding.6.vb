@@ -221,12 +221,12 @@ Partial Public Class Databinding
             ' warehouse's rows.
             Dim loadingdocks = _
             From Row As DataRow In datatableLoadingDocks.Rows.Cast(Of Object) _
-            Where Row("WarehouseID") Like CurrentWarehouseID.ToString _
+            Where Row.Field(Of Guid)("WarehouseID") = CurrentWarehouseID _
             Order By Row.Item("WarehouseOrdinal") _
             Select Row
 
             ' The SQL literal wraps the GUID in braces, while the in-memory filter above compares
-            ' the unbraced ToString form.
+            ' the Guid values, as OLE DB returns them.
             Me.dataadapterLoadingDocks = New OleDb.OleDbDataAdapter("SELECT * FROM " & GetTableName(GetType(objLoadingDock)) & _
                  " WHERE " & GetColumnMap(Me.cmapLoadingDocks, "WarehouseID") & " like '{" & Warehouse.WarehouseID.ToString & "}' ORDER BY WarehouseOrdinal", Me.ConnectionString)
 
@@ -294,7 +294,7 @@ Partial Public Class Databinding
             'Gets All Shipments related to Loading Dock provided.
             Dim Shipments = _
                 From Row As DataRow In datatableShipments.Rows.Cast(Of Object) _
-                Where Row("LoadingDockID") Like CurrentLoadingDockID.ToString _
+                Where Row.Field(Of Guid)("LoadingDockID") = CurrentLoadingDockID _
                 Order By Row.Item("SchedStartTime") _
                 Select Row
 
@@ -337,7 +337,7 @@ Partial Public Class Databinding
             ' Deferred until the loop, so it sees the rows Fill adds.
             Dim Orders = _
                 From Row As DataRow In datatableOrderHeaders.Rows.Cast(Of Object) _
-                Where Row("ShipmentID") Like CurrentShipmentID.ToString _
+                Where Row.Field(Of Guid)("ShipmentID") = CurrentShipmentID _
                 Order By Row.Item("OrderEntryID") _
                 Select Row
 
@@ -381,7 +381,7 @@ Partial Public Class Databinding
         Try
             Dim Orders = _
                 From Row As DataRow In datatableOrderDetails.Rows.Cast(Of Object) _
-                Where Row("OrderID") Like CurrentOrderID.ToString _
+                Where Row.Field(Of Guid)("OrderID") = CurrentOrderID _
                 Order By Row.Item("LineNumber") _
                 Select Row
 

@@ -358,7 +358,7 @@ Public Class FrameworkObjects
         ''' <summary>
         ''' Merges recurring and one-off dock closures into objGenericException entries, one per
         ''' dock per matching date. Each requested date must be a midnight value. Recurrence dates
-        ''' are midnight, and dock exceptions are matched on StartDate.Date and EndDate.Date.
+        ''' are midnight, and dock exceptions match every date from StartDate.Date to EndDate.Date.
         ''' Recurrences whose ObjectType is Shipment produce nothing. Every dock ID must belong to a
         ''' loaded dock: the lookup gives Nothing for an unknown ID, and reading its WarehouseID
         ''' then throws.
@@ -393,11 +393,10 @@ Public Class FrameworkObjects
                 Next
                 'check the dock exceptions
                 For Each CurLdEx As objLoadingDockException In LoadingDockExceptions
-                    ' Only the start day and the end day match. A closure from the 1st to the 3rd
-                    ' is not listed for the 2nd. If both the 1st and the 3rd are requested, it is
-                    ' added twice. DateStart and DateEnd are the closure's own, not clipped to the
-                    ' day.
-                    If CurLdEx.StartDate.Date = curDate Or CurLdEx.EndDate.Date = curDate Then
+                    ' Every day from the start day to the end day matches, so a closure from the
+                    ' 1st to the 3rd is listed once for each of those days that is requested.
+                    ' DateStart and DateEnd are the closure's own, not clipped to the day.
+                    If CurLdEx.StartDate.Date <= curDate And CurLdEx.EndDate.Date >= curDate Then
                         For Each curDock As Guid In CurLdEx.LoadingDocks
                             Dim cge As New objGenericException
                             cge.DateStart = CurLdEx.StartDate
@@ -599,6 +598,9 @@ Public Class FrameworkObjects
         Public Sub Remove()
             l_SELLEREXObject.Warehouses.Remove(Me)
             l_SELLEREXObject.SELLEREXDatabinding.RemoveWarehouse(Me)
+            For Each loadingDock In LoadingDocks
+                loadingDock.RemoveFromClosures()
+            Next
         End Sub
         ''' <summary>
         ''' Returns one more than the highest WarehouseOrdinal, counting up from 0. No docks gives
@@ -745,6 +747,18 @@ Public Class FrameworkObjects
         End Sub
         Public Sub Remove()
             l_SELLEREXObject.SELLEREXDatabinding.RemoveLoadingDock(Me)
+            RemoveFromClosures()
+        End Sub
+        ''' <summary>
+        ''' Takes the dock off every closure and recurrence that names it.
+        ''' </summary>
+        Friend Sub RemoveFromClosures()
+            For Each curException In l_SELLEREXObject.LoadingDockExceptions
+                curException.RemoveLoadingDock(LoadingDockID)
+            Next
+            For Each curRecurrence In l_SELLEREXObject.Recurrences
+                curRecurrence.RemoveObject(LoadingDockID)
+            Next
         End Sub
         ''' <summary>
         ''' The data layer runs first. If it throws, the dock stays in the warehouse's list.
@@ -1443,7 +1457,7 @@ Public Class FrameworkObjects
         ''' <summary>
         ''' True until the object is attached to a data row, by a load or by AddNew.
         ''' </summary>
-        Public ReadOnly Property IsNew() As Boolean
+        Friend ReadOnly Property IsNew() As Boolean
             Get
                 Return l_DataRow Is Nothing
             End Get
@@ -1512,11 +1526,11 @@ Public Class FrameworkObjects
             curRecurrenceDates.Clear()
             Select Case RecurrenceType
                 Case RecurrenceTypes.Daily
-                    ' DateDiff counts day boundaries crossed, so the end day is included. Start
-                    ' day 1, end day 10, Frequency 3 gives offsets 0, 3, 6, 9: four dates.
-                    ' Frequency must be at least 1. A Step of 0 never ends, and a negative step
-                    ' yields no dates.
-                    Dim DayFreq As Int64 = DateDiff(DateInterval.Day, RecurringStartDate, RecurringEndDate)
+                    ' The days are counted over the dates, so the end day is included whatever
+                    ' its time of day. Start day 1, end day 10, Frequency 3 gives offsets 0, 3,
+                    ' 6, 9: four dates. Frequency must be at least 1. A Step of 0 never ends,
+                    ' and a negative step yields no dates.
+                    Dim DayFreq As Int64 = DateDiff(DateInterval.Day, RecurringStartDate.Date, RecurringEndDate.Date)
                     For curValue As Int64 = 0 To DayFreq Step Frequency
                         curRecurrenceDates.Add(RecurringStartDate.AddDays(curValue).Date)
                     Next
@@ -1525,10 +1539,10 @@ Public Class FrameworkObjects
                     ' So a start on the 31st gives the last day of shorter months and returns to
                     ' the 31st where the month allows. DateDiff by month counts calendar
                     ' boundaries, so the last day of one month to the first of the next counts as
-                    ' 1.
+                    ' 1, and a last date past RecurringEndDate is left out.
                     Dim MonthFreq As Int64 = DateDiff(DateInterval.Month, RecurringStartDate, RecurringEndDate)
                     For curValue As Int64 = 0 To MonthFreq Step Frequency
-                        curRecurrenceDates.Add(RecurringStartDate.AddMonths(curValue).Date)
+                        If RecurringStartDate.AddMonths(curValue).Date <= RecurringEndDate.Date Then curRecurrenceDates.Add(RecurringStartDate.AddMonths(curValue).Date)
                     Next
                 Case RecurrenceTypes.Weekly
                     ' Here Frequency is in weeks, and DaysOfWeek picks the weekdays; DaysOfWeek
@@ -1627,7 +1641,7 @@ Public Class FrameworkObjects
         ''' <summary>
         ''' True until the object is attached to a data row, by a load or by AddNew.
         ''' </summary>
-        Public ReadOnly Property IsNew() As Boolean
+        Friend ReadOnly Property IsNew() As Boolean
             Get
                 Return l_DataRow Is Nothing
             End Get
@@ -1764,6 +1778,7 @@ Public Class FrameworkObjects
         End Sub
         Public Sub Remove()
             l_SELLEREXObject.SELLEREXDatabinding.RemoveCargoType(Me)
+            l_SELLEREXObject.CargoTypes.RemoveAt(l_SELLEREXObject.CargoTypes.IndexOfValue(Me))
         End Sub
 
     End Class

@@ -416,17 +416,17 @@ Public Class BusinessRuleObjects
                     ' to three branches therefore never throws, where Add would fail on the second
                     ' call.
                     responseObject.OptionalReturns("Shipment Conflicts") = myConflicts
-                    responseObject.Level = ResponseLevel.Warning
+                    If responseObject.Level < ResponseLevel.Warning Then responseObject.Level = ResponseLevel.Warning
                 End If
                 If myConflicts.exceptionConflicts.Count > 0 Then
                     responseObject.Responses.Add("Shipment Conflicts with Exception(s)")
                     responseObject.OptionalReturns("Shipment Conflicts") = myConflicts
-                    responseObject.Level = ResponseLevel.Warning
+                    If responseObject.Level < ResponseLevel.Warning Then responseObject.Level = ResponseLevel.Warning
                 End If
                 If myConflicts.recurringExceptionConflicts.Count > 0 Then
                     responseObject.Responses.Add("Shipment Conflicts with Recurring Exception(s)")
                     responseObject.OptionalReturns("Shipment Conflicts") = myConflicts
-                    responseObject.Level = ResponseLevel.Warning
+                    If responseObject.Level < ResponseLevel.Warning Then responseObject.Level = ResponseLevel.Warning
                 End If
             End If
         Catch ex As Exception

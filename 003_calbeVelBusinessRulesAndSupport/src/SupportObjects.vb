@@ -53,18 +53,18 @@ Public Class SupportObjects
                         ' For bound is inclusive, so a start on the 1st, an end on the 10th
                         ' and a frequency of 3 give the 1st, 4th, 7th and 10th.
                         Dim dailyDiffFig As Long = DateDiff(DateInterval.Day,
-                                                            curRecurrence.RecurringStartDate, curRecurrence.RecurringEndDate)
+                                                            curRecurrence.RecurringStartDate.Date, curRecurrence.RecurringEndDate.Date)
                         For dailyRecurrenceCC As Long = 0 To dailyDiffFig Step curRecurrence.Frequency
 
                             Dim curRecurrenceStartTime As DateTime = curRecurrence.RecurringStartDate.AddDays(dailyRecurrenceCC)
 
-                            ' Only the hour of ObjectStartDate and ObjectEndDate is used here,
-                            ' so 08:30 becomes 08:00 on each occurrence day.
+                            ' Each occurrence keeps ObjectStartDate's time of day and the span
+                            ' from ObjectStartDate to ObjectEndDate, as GetGenericExceptions does.
                             If timeOverlap(
                                    shipment2Test.SchedStartTime,
                                    shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectStartDate.Hour),
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectEndDate.Hour),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
                                    15) Then
 
 
@@ -90,12 +90,13 @@ Public Class SupportObjects
                             ' on the 31st lands on the 30th, or on the 28th or 29th in
                             ' February.
                             Dim curRecurrenceStartTime As DateTime = curRecurrence.RecurringStartDate.AddMonths(CInt(monthlyRecurrenceCC))
+                            If curRecurrenceStartTime.Date > curRecurrence.RecurringEndDate.Date Then Exit For
 
                             If timeOverlap(
                                    shipment2Test.SchedStartTime,
                                    shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectStartDate.Hour),
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectEndDate.Hour),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
                                    15) Then
 
                                 results.recurringExceptionConflicts.Add(curRecurrence)
@@ -108,8 +109,7 @@ Public Class SupportObjects
                         Dim fixedDateColl As New List(Of DateTime)
 
                         ' Dates come from FixedDates for the range, frequency and days of
-                        ' week. Each one is tested on its date with the same whole-hour
-                        ' window.
+                        ' week. Each one is tested on its date with the same window.
                         fixedDateColl = g_sellerexObjects.FixedDates(curRecurrence.RecurringStartDate,
                                                                 curRecurrence.RecurringEndDate,
                                                                 curRecurrence.Frequency,
@@ -120,8 +120,8 @@ Public Class SupportObjects
                             If timeOverlap(
                                    shipment2Test.SchedStartTime,
                                    shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectStartDate.Hour),
-                                   curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectEndDate.Hour),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
                                    15) Then
 
                                 results.recurringExceptionConflicts.Add(curRecurrence)
@@ -132,15 +132,13 @@ Public Class SupportObjects
 
                     Case RecurrenceTypes.Custom
 
-                        Dim datesOverTime As New List(Of DateTime)
-
-                        For Each curRecurrenceStartTime As DateTime In datesOverTime
+                        For Each curRecurrenceStartTime As DateTime In curRecurrence.CustomDates
 
                             If timeOverlap(
                                   shipment2Test.SchedStartTime,
                                   shipment2Test.SchedEndTime,
-                                  curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectStartDate.Hour),
-                                  curRecurrenceStartTime.Date.AddHours(curRecurrence.ObjectEndDate.Hour),
+                                  curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                                  curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
                                   15) Then
 
                                 results.recurringExceptionConflicts.Add(curRecurrence)
@@ -206,20 +204,21 @@ Public Class SupportObjects
                     Select Case RecurringLoadingDockException2Test.RecurrenceType
                         Case RecurrenceTypes.Daily
                             Dim dailyDiffFig As Long = DateDiff(DateInterval.Day,
-                                                                RecurringLoadingDockException2Test.RecurringStartDate, RecurringLoadingDockException2Test.RecurringEndDate)
+                                                                RecurringLoadingDockException2Test.RecurringStartDate.Date, RecurringLoadingDockException2Test.RecurringEndDate.Date)
 
                             For dailyRecurrenceCC As Long = 0 To dailyDiffFig Step RecurringLoadingDockException2Test.Frequency
 
                                 Dim curRecurrenceStartTime As DateTime = RecurringLoadingDockException2Test.RecurringStartDate.AddDays(dailyRecurrenceCC)
 
                                 ' Here the full time of day is kept, so 08:30 adds 30,600,000
-                                ' ms to the occurrence date. The shipment is passed first, the
-                                ' reverse of testLoadingDockExceptionConflict.
+                                ' ms to the occurrence date, and the end adds the span from
+                                ' ObjectStartDate to ObjectEndDate. The shipment is passed first,
+                                ' the reverse of testLoadingDockExceptionConflict.
                                 If timeOverlap(
                                        curShipment.SchedStartTime,
                                        curShipment.SchedEndTime,
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
+                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
                                        15) Then
 
                                     results.conflictingShipments.Add(curShipment)
@@ -237,12 +236,13 @@ Public Class SupportObjects
                             For monthlyRecurrenceCC As Long = 0 To monthlyDiffFig Step RecurringLoadingDockException2Test.Frequency
 
                                 Dim curRecurrenceStartTime As DateTime = RecurringLoadingDockException2Test.RecurringStartDate.AddMonths(CInt(monthlyRecurrenceCC))
+                                If curRecurrenceStartTime.Date > RecurringLoadingDockException2Test.RecurringEndDate.Date Then Exit For
 
                                 If timeOverlap(
                                        curShipment.SchedStartTime,
                                        curShipment.SchedEndTime,
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
+                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
                                        15) Then
 
                                     results.conflictingShipments.Add(curShipment)
@@ -266,7 +266,7 @@ Public Class SupportObjects
                                     curShipment.SchedStartTime,
                                        curShipment.SchedEndTime,
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
+                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
                                        15) Then
 
                                     results.conflictingShipments.Add(curShipment)
@@ -277,15 +277,13 @@ Public Class SupportObjects
 
                         Case RecurrenceTypes.Custom
 
-                            Dim datesOverTime As New List(Of DateTime)
-
-                            For Each curRecurrenceStartTime As DateTime In datesOverTime
+                            For Each curRecurrenceStartTime As DateTime In RecurringLoadingDockException2Test.CustomDates
 
                                 If timeOverlap(
                                      curShipment.SchedStartTime,
                                        curShipment.SchedEndTime,
                                        curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectEndDate.TimeOfDay.TotalMilliseconds),
+                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
                                        15) Then
 
                                     results.conflictingShipments.Add(curShipment)
