@@ -13,6 +13,7 @@ Public Class MainForm
     Public ReadOnly Schedule As New calbeVelSchedule With {.Dock = DockStyle.Fill, .TipsOnTimebarOver = True, .TipsOnTitleOver = True}
     Public ReadOnly DayView As New calbeVelDayView With {.Dock = DockStyle.Fill}
     Public ReadOnly Tree As New calbeVelObjectTree With {.Dock = DockStyle.Left, .Width = 320}
+    Public ReadOnly TreeMenu As New calbeVelObjectMenu
     Public ReadOnly DetailList As New calbeVelDetailList With {.Dock = DockStyle.Fill}
     Public ReadOnly Report As New calbeVelReport With {.Dock = DockStyle.Fill}
     Public ReadOnly ReportDate As New DateTimePicker With {.Format = DateTimePickerFormat.Short, .Width = 120}
@@ -29,7 +30,7 @@ Public Class MainForm
 
         Schedule.dbiSchedContextMenu = New calbeVelObjectMenu
         Schedule.SetMainObjects(Model, Rules, Model.LoadDateStart.Date, Model.LoadDateEnd.Date.AddDays(1))
-        For Each objectMenu In {Schedule.dbiSchedContextMenu, DayView.dbiDayViewContextMenu}
+        For Each objectMenu In {Schedule.dbiSchedContextMenu, DayView.dbiDayViewContextMenu, TreeMenu}
             WireMenu(objectMenu)
         Next
         AddHandler Schedule.clShipmentDoubleClick, Sub(sender, e) ShowDetail(e.argShipment)
@@ -46,11 +47,12 @@ Public Class MainForm
         DayView.SetWarehouseDetails(Model, Model.Warehouses, Model.LoadDateStart.Date, Nothing, Rules)
 
         Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
+        AddHandler TreeMenu.cmUpdatedData, Sub() Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
         AddHandler Tree.NodeClickWarehouse, Sub(ByRef warehouse) DetailList.LoadWarehouseDetail(warehouse)
         AddHandler Tree.NodeClickLoadingDock, Sub(ByRef dock, button) DetailList.LoadLoadingDockDetail(dock)
         AddHandler Tree.NodeClickShipment, Sub(ByRef shipment, button) DetailList.LoadShipmentDetail(shipment)
-        AddHandler Tree.NodeClickOrderHeader, Sub(ByRef order, button) DetailList.LoadOrderHeaderDetail(order)
-        AddHandler Tree.NodeClickOrderDetail, Sub(ByRef line, button) DetailList.LoadOrderDetailDetail(line)
+        AddHandler Tree.NodeClickOrderHeader, Sub(ByRef order, button) If button = MouseButtons.Right Then ShowTreeMenu(order) Else DetailList.LoadOrderHeaderDetail(order)
+        AddHandler Tree.NodeClickOrderDetail, Sub(ByRef line, button) If button = MouseButtons.Right Then ShowTreeMenu(line) Else DetailList.LoadOrderDetailDetail(line)
         DetailList.LoadObjects(Model)
         AddHandler DetailList.WarehouseClicked, Sub(ByRef warehouse, ByRef e) DetailList.LoadWarehouseDetail(warehouse)
         AddHandler DetailList.LoadingDockClicked, Sub(ByRef dock, ByRef e) DetailList.LoadLoadingDockDetail(dock)
@@ -71,6 +73,12 @@ Public Class MainForm
         AddHandler Report.reportLineDblClick, Sub(sender, e) If e.NodeTagObject IsNot Nothing Then ShowDetail(e.NodeTagObject)
 
         Dim tabs As New TabControl With {.Dock = DockStyle.Fill}
+        ' Each control shows the other's changes once its tab is chosen.
+        AddHandler tabs.SelectedIndexChanged,
+            Sub()
+                Schedule.DataRefresh()
+                DayView.DataRefresh()
+            End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
         tabs.TabPages.Add(Page("Day view", DayView, Bar(warehouseDay, DockChoice, dockDates)))
         tabs.TabPages.Add(Page("Tree and details", DetailList, Tree))
@@ -94,6 +102,11 @@ Public Class MainForm
         Return Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).ElementAt(DockChoice.SelectedIndex)
     End Function
 
+    Private Sub ShowTreeMenu(ByVal modelObject As Object)
+        TreeMenu.BuildMenu(modelObject)
+        TreeMenu.Show(Cursor.Position)
+    End Sub
+
     Private Sub WireMenu(ByVal objectMenu As calbeVelObjectMenu)
         objectMenu.SELLEREXObjects = Model
         objectMenu.MyBusinessRules = Rules
@@ -113,6 +126,26 @@ Public Class MainForm
                 shipment.SchedStartTime = Schedule.HitTest().DateTimeAt
                 shipment.SchedEndTime = shipment.SchedStartTime.AddHours(1)
                 shipment.AddNew(e.argsLoadingDock)
+                Schedule.DataRefresh()
+            End Sub
+        AddHandler objectMenu.cmLoadingDockAddExceptionClicked,
+            Sub(sender, e)
+                If e.argsExceptionType = calbeVelObjectMenu.SELLEREXLoadingDockAddExceptionsArgs.ExceptionType.LoadingDockException Then
+                    Dim closure As New objLoadingDockException(Model)
+                    closure.StartDate = e.argsDateTimeAt
+                    closure.EndDate = e.argsDateTimeAt.AddHours(1)
+                    closure.AddNew()
+                    closure.AddLoadingDock(e.argsLoadingDock.LoadingDockID)
+                Else
+                    ' Daily, at that time for an hour, from that day to the last loaded day.
+                    Dim recurrence As New objRecurrence(Model)
+                    recurrence.RecurringStartDate = e.argsDateTimeAt.Date
+                    recurrence.RecurringEndDate = Model.LoadDateEnd.Date
+                    recurrence.ObjectStartDate = e.argsDateTimeAt
+                    recurrence.ObjectEndDate = e.argsDateTimeAt.AddHours(1)
+                    recurrence.AddNew()
+                    recurrence.AddRecurrenceObject(e.argsLoadingDock.LoadingDockID)
+                End If
                 Schedule.DataRefresh()
             End Sub
         AddHandler objectMenu.cmShipmentAddOrderHeaderClicked,

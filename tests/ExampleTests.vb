@@ -34,12 +34,12 @@ Public Class ExampleTests
         Return server.LoadedModel().GetLoadingDockFromGUID(shipment.LoadingDockID).Description
     End Function
 
-    ''' <summary>Where a time falls on a row of the schedule, found through its own DateTimeAt.</summary>
+    ''' <summary>Where a time falls on a row of the schedule (rows of 22 pixels below the title and the 36-pixel time scale), found through its own DateTimeAt.</summary>
     Private Function At(ByVal bars As dbiSchedule, ByVal row As Integer, ByVal moment As Date) As Point
         Dim left = bars.ListWidth + bars.SplitterBarWidth
         Dim origin = bars.DateTimeAt(New Point(left, 0))
         Dim span = bars.DateTimeAt(New Point(left + 1000, 0)) - origin
-        Return New Point(left + CInt(1000 * (moment - origin).TotalMinutes / span.TotalMinutes), bars.TitleHeight + 22 * row + 11)
+        Return New Point(left + CInt(1000 * (moment - origin).TotalMinutes / span.TotalMinutes), bars.TitleHeight + 36 + 22 * row + 11)
     End Function
 
     <Fact>
@@ -173,6 +173,51 @@ Public Class ExampleTests
 
         Dim detail = Answer(Of dlgSELLEREXObjectDetail)("Cancel_Button", Sub() Choose(flour, "Shipment: Flour delivery", "Shipment Detail"))
         Assert.Equal("Details for Shipment: Flour delivery", detail.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ObjectMenu_PutsBackACargoTypeWhoseRemovalTheRuleDialogRefuses()
+        ' With two docks at ordinal 1, the dock rule warns on each change to North Dock 2.
+        Dim dock2 = form.Model.Warehouses(0).LoadingDocks(1)
+        dock2.WarehouseOrdinal = 1
+        Dim dry = form.Model.CargoTypes("Dry").CargoID
+        Answer(Of dlgBusinessRule)("Cancel_Button", Sub() Choose(dock2, "LoadingDock: North Dock 2", "Accepted Cargo Types", "Dry"))
+        PumpUntil(Function() dock2.CargoTypes.Contains(dry), "the refused removal was not undone")
+        Assert.Contains(dry, server.LoadedModel().GetLoadingDockFromGUID(dock2.LoadingDockID).CargoTypes)
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleMenu_AddsAClosureAndARecurringClosureOnTheDockAtTheTimeClicked()
+        Dim bars = Inner(Of dbiSchedule)(form.Schedule, "dbiScheduleMain")
+        bars.Items(0).Expand()
+        Dim dock3 = form.Model.Warehouses(0).LoadingDocks(2)
+        For Each kind In {"Add Loading Dock Exception", "Add Recurring Loading Dock Exception"}
+            Dim at16 = At(bars, 3, Monday.AddHours(16))
+            Mouse(bars, "MouseMove", at16)
+            Mouse(bars, "MouseClick", at16, MouseButtons.Right)
+            Item(form.Schedule.dbiSchedContextMenu.Items, "LoadingDock: North Dock 3", kind).PerformClick()
+            form.Schedule.dbiSchedContextMenu.Close()
+        Next
+        Dim loaded = server.LoadedModel()
+        Dim closure = loaded.LoadingDockExceptions.Single(Function(c) c.LoadingDocks.Contains(dock3.LoadingDockID))
+        Assert.Equal(16, closure.StartDate.Hour)
+        Assert.Equal(dock3.LoadingDockID, loaded.Recurrences.Single(Function(r) r.RecurringObjects.Contains(dock3.LoadingDockID)).RecurringObjects.Single())
+        Assert.Equal(2, CType(bars.Items(0).Items(2), dbiScheduleItem).CustomAreas.Where(Function(a) a.Start.Date = Monday AndAlso a.Start.Hour = 16).Count())
+    End Sub
+
+    <Fact>
+    Public Sub ObjectTree_RightClickOpensTheObjectMenuOfAnOrderHeaderAndALine()
+        Dim tree = Inner(Of Dbi.WinControl.List.dbiList)(form.Tree, "dbiListTree")
+        Dim nodes = tree.Items.SelectMany(Function(w) w.Items).SelectMany(Function(d) d.Items).SelectMany(Function(s) s.Items).ToList()
+        Dim order = nodes.First(Function(n) n.Tag.OrderEntryID = "PO-1003")
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(order, MouseButtons.Right))
+        Item(form.TreeMenu.Items, "Order Header: PO-1003", "Add Order Detail").PerformClick()
+        form.TreeMenu.Close()
+        PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 2, "the order line was not added")
+
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(order.Items(0), MouseButtons.Right))
+        Assert.Equal("Order Detail: 1", form.TreeMenu.Items(0).Text)
+        form.TreeMenu.Close()
     End Sub
 
     Private Function Field(Of T As Control)(ByVal dialog As Form, ByVal propertyName As String) As T

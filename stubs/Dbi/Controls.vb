@@ -53,6 +53,8 @@ Namespace Dbi.WinControl.Tips
                 ShowInTaskbar = False
                 StartPosition = FormStartPosition.Manual
                 TopMost = True
+                ' A disabled window cannot take the focus when it is first shown.
+                Enabled = False
             End Sub
 
             Protected Overrides ReadOnly Property ShowWithoutActivation As Boolean

@@ -307,13 +307,17 @@ Namespace Dbi.WinControl.DayView
                     Dim left = TimeWidth + (index - HorzScrollValue) * ColumnWidth
                     TextRenderer.DrawText(g, columns(index).Item1, If(HeaderFont, Font), New Rectangle(left, TitleHeight, ColumnWidth, HeaderHeight), HeaderForeColor)
                     g.DrawLine(separator, left, TitleHeight, left, Height)
-                    For Each area In CustomAreas.Where(Function(a) InColumn(columns(index), a.Start, a.End, a.LocationID))
+                    ' An area without a LocationID belongs to every column; areas are clipped to the grid.
+                    Dim state = g.Save()
+                    g.SetClip(New Rectangle(left, GridTop, ColumnWidth, Math.Max(0, Height - GridTop)))
+                    For Each area In CustomAreas.Where(Function(a) InColumn(columns(index), a.Start, a.End, If(String.IsNullOrEmpty(a.LocationID), columns(index).Item3, a.LocationID)))
                         Dim top = If(area.Start.Date < columns(index).Item2, GridTop, YOf(area.Start))
                         Dim bottom = If(area.End.Date > columns(index).Item2, Height, YOf(area.End))
                         Using shade As New SolidBrush(Color.FromArgb(160, area.BackColor))
                             g.FillRectangle(shade, left + 1, top, ColumnWidth - 2, Math.Max(1, bottom - top))
                         End Using
                     Next
+                    g.Restore(state)
                 Next
             End Using
             For Each appointment In Appointments

@@ -177,7 +177,9 @@ Namespace Dbi.WinControl.List
                 Else
                     Dim left = row.Item2
                     Dim cells = node.Text.Split(BreakChar)
-                    For i = 0 To Columns.Count - 1
+                    ' A row of one cell, such as a group heading, runs across the row's width.
+                    If cells.Length = 1 Then TextRenderer.DrawText(g, cells(0), font, New Rectangle(left, row.Item3.Top, row.Item3.Right - left, lineHeight), fore, TextFormatFlags.Left)
+                    For i = 0 To If(cells.Length = 1, -1, Columns.Count - 1)
                         If i < cells.Length Then TextRenderer.DrawText(g, cells(i), font, New Rectangle(left, row.Item3.Top, Columns(i).Width, lineHeight), fore, TextFormatFlags.Left)
                         left += Columns(i).Width
                     Next

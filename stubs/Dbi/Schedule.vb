@@ -125,7 +125,7 @@ Namespace Dbi.WinControl.Schedule
     Public Class dbiSchedule
         Inherits Control
         Private Const RowHeight As Integer = 22
-        Private Const RulerHeight As Integer = 20
+        Private Const RulerHeight As Integer = 36
         Private Const Grip As Integer = 4
         Private Enum Drag
             None
@@ -331,7 +331,7 @@ Namespace Dbi.WinControl.Schedule
 
         Private ReadOnly Property RowsTop As Integer
             Get
-                Return If(DisplayTitle, TitleHeight, 0) + If(DisplayHeader, RulerHeight, 0)
+                Return If(DisplayTitle, TitleHeight, 0) + RulerHeight
             End Get
         End Property
 
@@ -426,7 +426,7 @@ Namespace Dbi.WinControl.Schedule
                     g.DrawLine(line, 0, top + RowHeight - 1, Width, top + RowHeight - 1)
                 Next
             End Using
-            If DisplayHeader Then PaintRuler(g)
+            PaintRuler(g)
             Using splitter As New SolidBrush(SplitterBarColor)
                 g.FillRectangle(splitter, ListWidth, If(DisplayTitle, TitleHeight, 0), SplitterBarWidth, Height)
             End Using
@@ -469,26 +469,41 @@ Namespace Dbi.WinControl.Schedule
                     g.FillRectangle(brush, box)
                     g.DrawRectangle(border, box)
                 End Using
-                TextRenderer.DrawText(g, bar.Text, Font, box, TimeBarForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+                ' The text is dark on a light fill and white on a dark one, so it reads on either.
+                TextRenderer.DrawText(g, bar.Text, Font, box, If(fill.GetBrightness() > 0.6F, Color.Black, Color.White), TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
             Next
             g.Restore(state)
         End Sub
 
+        ''' <summary>The time scale: each day's date along its upper half and, on an hour axis, the hours along its lower half.</summary>
         Private Sub PaintRuler(ByVal g As Graphics)
             Dim top = If(DisplayTitle, TitleHeight, 0)
+            Dim half = RulerHeight \ 2
             Using back As New SolidBrush(RulerBackColor), tick As New Pen(RulerLineColor)
                 g.FillRectangle(back, TimeLeft, top, Width - TimeLeft, RulerHeight)
-                Dim unit = If(Axis.TimeType = enumTimeType.TIME, 60.0, 1440.0)
-                Dim steps = Math.Max(1, CInt(Math.Ceiling(60 / (unit * PixelsPerMinute))))
-                Dim moment = Axis.Start.Date
-                While moment <= Axis.End
-                    Dim x = XOf(moment)
-                    If x >= TimeLeft AndAlso x <= Width Then
-                        g.DrawLine(tick, x, top + RulerHeight \ 2, x, top + RulerHeight)
-                        TextRenderer.DrawText(g, moment.ToString(If(Axis.TimeType = enumTimeType.TIME, "HH:mm", "dd MMM")), Font, New Point(x + 2, top + 2), RulerForeColor)
+                Dim state = g.Save()
+                g.SetClip(New Rectangle(TimeLeft, top, Math.Max(0, Width - TimeLeft), RulerHeight))
+                Dim hourStep = Math.Max(1, CInt(Math.Ceiling(40 / (60 * PixelsPerMinute))))
+                Dim day = Axis.Start.Date
+                While day <= Axis.End
+                    Dim x = XOf(day), nextX = XOf(day.AddDays(1))
+                    If nextX >= TimeLeft AndAlso x <= Width Then
+                        g.DrawLine(tick, x, top, x, top + RulerHeight)
+                        ' A day scrolled partly out of view keeps its date at the left edge.
+                        Dim textLeft = Math.Max(x, TimeLeft) + 2
+                        TextRenderer.DrawText(g, day.ToString("ddd dd MMM yyyy"), Font, New Rectangle(textLeft, top, Math.Max(0, nextX - textLeft), half), RulerForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+                        If Axis.TimeType = enumTimeType.TIME Then
+                            For hourOfDay = 0 To 23 Step hourStep
+                                Dim hourX = XOf(day.AddHours(hourOfDay))
+                                g.DrawLine(tick, hourX, top + half, hourX, top + RulerHeight)
+                                TextRenderer.DrawText(g, hourOfDay.ToString("00") & ":00", Font, New Point(hourX + 2, top + half + 2), RulerForeColor)
+                            Next
+                        End If
                     End If
-                    moment = moment.AddMinutes(unit * steps)
+                    day = day.AddDays(1)
                 End While
+                g.DrawLine(tick, TimeLeft, top + RulerHeight - 1, Width, top + RulerHeight - 1)
+                g.Restore(state)
             End Using
         End Sub
 
@@ -545,6 +560,12 @@ Namespace Dbi.WinControl.Schedule
                 hoverBar = bar
                 RaiseEvent ItemMouseOver(Me, New ItemMouseOverEventArgs With {.ScheduleItem = row, .TimeBarItem = bar})
             End If
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            hoverRow = Nothing
+            hoverBar = Nothing
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)

@@ -512,10 +512,15 @@ Public Class dlgBusinessRule
                 objObjectMenu.TriggerUpdateDataTimer()
             Else
                 With oLoadingDockArgs
-                    ' The undo removes argsCargoType from the dock, which treats the change being
-                    ' checked as the addition of that cargo type.
-                    .argsLoadingDock.RemoveCargoType(.argsCargoType.CargoID)
+                    ' The refused change is reversed from the recorded status, as the menu's own
+                    ' undo does: an add is undone with a remove, and a remove with an add.
+                    If .argsChangeStatus = calbeVelObjectMenu.SELLEREXLoadingDockCargoChangeArgs.CargoChangeStatus.toAdd Then
+                        .argsLoadingDock.RemoveCargoType(.argsCargoType.CargoID)
+                    Else
+                        .argsLoadingDock.AddCargoType(.argsCargoType.CargoID)
+                    End If
                 End With
+                objObjectMenu.TriggerUpdateDataTimer()
             End If
 
         Catch ex As Exception
