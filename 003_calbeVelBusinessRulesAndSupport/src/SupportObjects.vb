@@ -47,107 +47,25 @@ Public Class SupportObjects
                           Select curRecurrence
 
             For Each curRecurrence As objRecurrence In RLDEQry
-                Select Case curRecurrence.RecurrenceType
-                    Case RecurrenceTypes.Daily
-                        ' Occurrences fall every Frequency days from RecurringStartDate. The
-                        ' For bound is inclusive, so a start on the 1st, an end on the 10th
-                        ' and a frequency of 3 give the 1st, 4th, 7th and 10th.
-                        Dim dailyDiffFig As Long = DateDiff(DateInterval.Day,
-                                                            curRecurrence.RecurringStartDate.Date, curRecurrence.RecurringEndDate.Date)
-                        For dailyRecurrenceCC As Long = 0 To dailyDiffFig Step curRecurrence.Frequency
+                ' GetRecurrenceDates gives each occurrence's day. Each occurrence keeps
+                ' ObjectStartDate's time of day and the span from ObjectStartDate to ObjectEndDate,
+                ' as GetGenericExceptions does.
+                For Each curRecurrenceStartTime As DateTime In curRecurrence.GetRecurrenceDates()
 
-                            Dim curRecurrenceStartTime As DateTime = curRecurrence.RecurringStartDate.AddDays(dailyRecurrenceCC)
+                    If timeOverlap(
+                           shipment2Test.SchedStartTime,
+                           shipment2Test.SchedEndTime,
+                           curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                           curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
+                           15) Then
 
-                            ' Each occurrence keeps ObjectStartDate's time of day and the span
-                            ' from ObjectStartDate to ObjectEndDate, as GetGenericExceptions does.
-                            If timeOverlap(
-                                   shipment2Test.SchedStartTime,
-                                   shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
-                                   15) Then
+                        ' A recurrence is added once for each occurrence it clashes on, so it
+                        ' can appear several times in the list.
+                        results.recurringExceptionConflicts.Add(curRecurrence)
 
+                    End If
 
-                                ' A recurrence is added once for each occurrence it clashes
-                                ' on, so it can appear several times in the list.
-                                results.recurringExceptionConflicts.Add(curRecurrence)
-
-                            End If
-
-                        Next
-
-
-                    Case RecurrenceTypes.Monthly
-
-                        ' DateDiff by month counts calendar months crossed, not whole months,
-                        ' so 31 Jan to 1 Feb gives 1.
-                        Dim monthlyDiffFig As Long = DateDiff(DateInterval.Month,
-                                                              curRecurrence.RecurringStartDate, curRecurrence.RecurringEndDate)
-
-                        For monthlyRecurrenceCC As Long = 0 To monthlyDiffFig Step curRecurrence.Frequency
-
-                            ' AddMonths clamps to the last day of shorter months, so a start
-                            ' on the 31st lands on the 30th, or on the 28th or 29th in
-                            ' February.
-                            Dim curRecurrenceStartTime As DateTime = curRecurrence.RecurringStartDate.AddMonths(CInt(monthlyRecurrenceCC))
-                            If curRecurrenceStartTime.Date > curRecurrence.RecurringEndDate.Date Then Exit For
-
-                            If timeOverlap(
-                                   shipment2Test.SchedStartTime,
-                                   shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
-                                   15) Then
-
-                                results.recurringExceptionConflicts.Add(curRecurrence)
-
-                            End If
-
-                        Next
-
-                    Case RecurrenceTypes.Weekly
-                        Dim fixedDateColl As New List(Of DateTime)
-
-                        ' Dates come from FixedDates for the range, frequency and days of
-                        ' week. Each one is tested on its date with the same window.
-                        fixedDateColl = g_sellerexObjects.FixedDates(curRecurrence.RecurringStartDate,
-                                                                curRecurrence.RecurringEndDate,
-                                                                curRecurrence.Frequency,
-                                                                curRecurrence.DaysOfWeek)
-
-                        For Each curRecurrenceStartTime As DateTime In fixedDateColl
-
-                            If timeOverlap(
-                                   shipment2Test.SchedStartTime,
-                                   shipment2Test.SchedEndTime,
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                   curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
-                                   15) Then
-
-                                results.recurringExceptionConflicts.Add(curRecurrence)
-
-                            End If
-
-                        Next
-
-                    Case RecurrenceTypes.Custom
-
-                        For Each curRecurrenceStartTime As DateTime In curRecurrence.CustomDates
-
-                            If timeOverlap(
-                                  shipment2Test.SchedStartTime,
-                                  shipment2Test.SchedEndTime,
-                                  curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                  curRecurrenceStartTime.Date.AddMilliseconds(curRecurrence.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, curRecurrence.ObjectStartDate, curRecurrence.ObjectEndDate)),
-                                  15) Then
-
-                                results.recurringExceptionConflicts.Add(curRecurrence)
-
-                            End If
-
-                        Next
-
-                End Select
+                Next
 
             Next
 
@@ -190,108 +108,35 @@ Public Class SupportObjects
 
     ''' <summary>
     ''' Finds shipments on the given docks that any occurrence of a recurring closure would hit.
-    ''' Occurrences are rebuilt for every shipment, and a shipment is added once for each
-    ''' occurrence it clashes with.
+    ''' A shipment is added once for each occurrence it clashes with.
     ''' </summary>
     Public Shared Function testRecurringLoadingDockExceptionConflict(ByVal RecurringLoadingDockException2Test As objRecurrence, ByVal curLoadingDocks As List(Of objLoadingDock)) As LoadingDockExceptionConflicts
 
         Dim results As New LoadingDockExceptionConflicts
         Try
 
+            ' The occurrences' days, from GetRecurrenceDates; each occurrence's window is built as in
+            ' testShipmentConflict.
+            Dim occurrences As List(Of Date) = RecurringLoadingDockException2Test.GetRecurrenceDates()
             For Each curLoadingDock As objLoadingDock In curLoadingDocks
 
                 For Each curShipment As objShipment In curLoadingDock.Shipments
-                    Select Case RecurringLoadingDockException2Test.RecurrenceType
-                        Case RecurrenceTypes.Daily
-                            Dim dailyDiffFig As Long = DateDiff(DateInterval.Day,
-                                                                RecurringLoadingDockException2Test.RecurringStartDate.Date, RecurringLoadingDockException2Test.RecurringEndDate.Date)
+                    ' The shipment is passed first, the reverse of
+                    ' testLoadingDockExceptionConflict.
+                    For Each curRecurrenceStartTime As DateTime In occurrences
 
-                            For dailyRecurrenceCC As Long = 0 To dailyDiffFig Step RecurringLoadingDockException2Test.Frequency
+                        If timeOverlap(
+                               curShipment.SchedStartTime,
+                               curShipment.SchedEndTime,
+                               curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
+                               curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
+                               15) Then
 
-                                Dim curRecurrenceStartTime As DateTime = RecurringLoadingDockException2Test.RecurringStartDate.AddDays(dailyRecurrenceCC)
+                            results.conflictingShipments.Add(curShipment)
 
-                                ' Here the full time of day is kept, so 08:30 adds 30,600,000
-                                ' ms to the occurrence date, and the end adds the span from
-                                ' ObjectStartDate to ObjectEndDate. The shipment is passed first,
-                                ' the reverse of testLoadingDockExceptionConflict.
-                                If timeOverlap(
-                                       curShipment.SchedStartTime,
-                                       curShipment.SchedEndTime,
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
-                                       15) Then
+                        End If
 
-                                    results.conflictingShipments.Add(curShipment)
-
-                                End If
-
-                            Next
-
-
-                        Case RecurrenceTypes.Monthly
-
-                            Dim monthlyDiffFig As Long = DateDiff(DateInterval.Month,
-                                                                  RecurringLoadingDockException2Test.RecurringStartDate, RecurringLoadingDockException2Test.RecurringEndDate)
-
-                            For monthlyRecurrenceCC As Long = 0 To monthlyDiffFig Step RecurringLoadingDockException2Test.Frequency
-
-                                Dim curRecurrenceStartTime As DateTime = RecurringLoadingDockException2Test.RecurringStartDate.AddMonths(CInt(monthlyRecurrenceCC))
-                                If curRecurrenceStartTime.Date > RecurringLoadingDockException2Test.RecurringEndDate.Date Then Exit For
-
-                                If timeOverlap(
-                                       curShipment.SchedStartTime,
-                                       curShipment.SchedEndTime,
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
-                                       15) Then
-
-                                    results.conflictingShipments.Add(curShipment)
-
-                                End If
-
-                            Next
-
-                        Case RecurrenceTypes.Weekly
-
-                            Dim fixedDateColl As New List(Of DateTime)
-
-                            fixedDateColl = g_sellerexObjects.FixedDates(RecurringLoadingDockException2Test.RecurringStartDate,
-                                                                    RecurringLoadingDockException2Test.RecurringEndDate,
-                                                                    RecurringLoadingDockException2Test.Frequency,
-                                                                    RecurringLoadingDockException2Test.DaysOfWeek)
-
-                            For Each curRecurrenceStartTime As DateTime In fixedDateColl
-
-                                If timeOverlap(
-                                    curShipment.SchedStartTime,
-                                       curShipment.SchedEndTime,
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
-                                       15) Then
-
-                                    results.conflictingShipments.Add(curShipment)
-
-                                End If
-
-                            Next
-
-                        Case RecurrenceTypes.Custom
-
-                            For Each curRecurrenceStartTime As DateTime In RecurringLoadingDockException2Test.CustomDates
-
-                                If timeOverlap(
-                                     curShipment.SchedStartTime,
-                                       curShipment.SchedEndTime,
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds),
-                                       curRecurrenceStartTime.Date.AddMilliseconds(RecurringLoadingDockException2Test.ObjectStartDate.TimeOfDay.TotalMilliseconds).AddSeconds(DateDiff(DateInterval.Second, RecurringLoadingDockException2Test.ObjectStartDate, RecurringLoadingDockException2Test.ObjectEndDate)),
-                                       15) Then
-
-                                    results.conflictingShipments.Add(curShipment)
-
-                                End If
-
-                            Next
-                    End Select
+                    Next
 
                 Next
 
