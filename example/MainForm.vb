@@ -76,8 +76,8 @@ Public Class MainForm
         ' Each control shows the other's changes once its tab is chosen.
         AddHandler tabs.SelectedIndexChanged,
             Sub()
-                Schedule.DataRefresh()
-                DayView.DataRefresh()
+                If tabs.SelectedTab.Contains(Schedule) Then Schedule.DataRefresh()
+                If tabs.SelectedTab.Contains(DayView) Then DayView.DataRefresh()
             End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
         tabs.TabPages.Add(Page("Day view", DayView, Bar(warehouseDay, DockChoice, dockDates)))
