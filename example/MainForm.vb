@@ -153,6 +153,7 @@ Public Class MainForm
                 Dim order As New objOrderHeader(Model)
                 order.ShipmentID = e.argsShipment.ShipmentID
                 order.AddNew(e.argsShipment)
+                Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
             End Sub
         AddHandler objectMenu.cmOrderHeaderAddOrderDetailClicked,
             Sub(sender, e)
@@ -160,6 +161,7 @@ Public Class MainForm
                 line.OrderID = e.argsOrderHeader.OrderID
                 line.LineNumber = e.argsOrderHeader.OrderDetails.Count + 1
                 line.AddNew(e.argsOrderHeader)
+                Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
             End Sub
     End Sub
 

@@ -7,7 +7,7 @@ Imports Dbi.WinControl.Schedule
 
 ''' <summary>
 ''' The controls' jobs that need no database, as a host creates the controls: the weekday picker,
-''' the style schemes and the print-settings panels.
+''' the style schemes, the day view of a dock and the print-settings panels.
 ''' </summary>
 Public Class ControlTests
 
@@ -47,6 +47,23 @@ Public Class ControlTests
 
         ' An unknown scheme gets the blue set.
         Assert.Equal(dbiStylerOptions.GetResources("Blue").ScheduleXML, dbiStylerOptions.GetResources("Teal").ScheduleXML)
+    End Sub
+
+    <Fact>
+    Public Sub DayView_DrawsADocksClosuresOverTheShownDatesAsTheModelListsThem()
+        Dim model As New objSELLEREXObjects()
+        Dim dock = NewDock(model, NewWarehouse(model), 1)
+        NewClosure(model, dock, #3/2/2027 10:00:00 AM#, #3/4/2027 10:00:00 AM#)
+        ' Nightly 22:00 to 02:00 up to 5 March 05:00, and monthly from 3 February to 2 March.
+        NewWeeklyClosure(model, dock, #3/3/2027 6:00:00 AM#, #3/5/2027 5:00:00 AM#, #3/3/2027 10:00:00 PM#, #3/4/2027 2:00:00 AM#).RecurrenceType = RecurrenceTypes.Daily
+        NewWeeklyClosure(model, dock, #2/3/2027#, #3/2/2027#, #2/3/2027 9:00:00 AM#, #2/3/2027 10:00:00 AM#).RecurrenceType = RecurrenceTypes.Monthly
+
+        Dim view As New calbeVelDayView
+        view.SetLoadingDockDetails(model, dock, #3/3/2027#, #3/5/2027#)
+        Dim drawn = CType(view.Controls.Find("DbiDayView1", True).Single(), dbiDayView).CustomAreas.Select(Function(a) Tuple.Create(a.Start, a.End))
+        Dim listed = model.GetGenericExceptionsByLoadingDock(dock, #3/3/2027#, #3/5/2027#).Select(Function(g) Tuple.Create(g.DateStart, g.DateEnd)).Distinct()
+        Assert.Equal(4, drawn.Count)
+        Assert.Equal(listed.OrderBy(Function(t) t.Item1), drawn.OrderBy(Function(t) t.Item1))
     End Sub
 
     <Fact>

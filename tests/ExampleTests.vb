@@ -206,18 +206,21 @@ Public Class ExampleTests
     End Sub
 
     <Fact>
-    Public Sub ObjectTree_RightClickOpensTheObjectMenuOfAnOrderHeaderAndALine()
+    Public Sub ObjectTree_RightClickOpensTheObjectMenuAndTheTreeFollowsItsAddsAndDeletes()
         Dim tree = Inner(Of Dbi.WinControl.List.dbiList)(form.Tree, "dbiListTree")
-        Dim nodes = tree.Items.SelectMany(Function(w) w.Items).SelectMany(Function(d) d.Items).SelectMany(Function(s) s.Items).ToList()
-        Dim order = nodes.First(Function(n) n.Tag.OrderEntryID = "PO-1003")
-        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(order, MouseButtons.Right))
+        Dim orders = Function() tree.Items.SelectMany(Function(w) w.Items).SelectMany(Function(d) d.Items).SelectMany(Function(s) s.Items).Where(Function(n) n.Tag.OrderEntryID = "PO-1003").ToList()
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(orders().Single(), MouseButtons.Right))
         Item(form.TreeMenu.Items, "Order Header: PO-1003", "Add Order Detail").PerformClick()
         form.TreeMenu.Close()
         PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 2, "the order line was not added")
+        Assert.Equal({"1", "2"}, orders().Single().Items.Select(Function(n) n.Text))
 
-        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(order.Items(0), MouseButtons.Right))
-        Assert.Equal("Order Detail: 1", form.TreeMenu.Items(0).Text)
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(orders().Single().Items(0), MouseButtons.Right))
+        Item(form.TreeMenu.Items, "Order Detail: 1", "Delete Order Detail").PerformClick()
         form.TreeMenu.Close()
+        PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 1, "the order line was not deleted")
+        PumpUntil(Function() orders().Single().Items.Count = 1, "the tree still shows the deleted line")
+        Assert.Equal("2", orders().Single().Items.Single().Text)
     End Sub
 
     Private Function Field(Of T As Control)(ByVal dialog As Form, ByVal propertyName As String) As T

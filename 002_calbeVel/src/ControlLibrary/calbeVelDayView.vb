@@ -538,8 +538,9 @@ Partial Public Class calbeVelDayView
 
             'display exceptions
             For Each objGenEx In Me.MainSELLEREXObjects.LoadingDockExceptions
-                ' Only exceptions that touch a displayed date and list this dock are drawn.
-                If l_LoadingDockDisplayDates.Contains(objGenEx.StartDate.Date) Or l_LoadingDockDisplayDates.Contains(objGenEx.EndDate) Then
+                ' Only exceptions that cover a displayed date, from their start day to their end
+                ' day, and list this dock are drawn.
+                If l_LoadingDockDisplayDates.Exists(Function(dteShown) objGenEx.StartDate.Date <= dteShown.Date And dteShown.Date <= objGenEx.EndDate.Date) Then
                     If objGenEx.LoadingDocks.Contains(l_LoadingDock.LoadingDockID) Then
                         Dim ddbCustom As New dbiCustomArea(objGenEx.StartDate, objGenEx.EndDate, ExceptionColor, True)
                         ddbCustom.LocationID = l_LoadingDock.LoadingDockID.ToString
@@ -553,75 +554,28 @@ Partial Public Class calbeVelDayView
             For Each objRc In Me.MainSELLEREXObjects.Recurrences
                 If objRc.ObjectType = RecurrenceObjectType.DockException Then
                     If objRc.RecurringObjects.Contains(l_LoadingDock.LoadingDockID) Then
-                        Select Case objRc.RecurrenceType
-                            Case RecurrenceTypes.Daily
-                                Dim intDaysDiff As Long = DateAndTime.DateDiff(DateInterval.Day, objRc.RecurringStartDate, objRc.RecurringEndDate)
-
-                                ' Occurrences fall every Frequency days from RecurringStartDate.
-                                ' For example, 1 Mar to 10 Mar with Frequency 3 gives 1, 4, 7 and
-                                ' 10 Mar. Frequency must be positive, because a step of 0 never
-                                ' ends this loop.
-                                For i As Long = 0 To intDaysDiff Step objRc.Frequency
-                                    Dim dteToday As DateTime = objRc.RecurringStartDate.AddDays(i)
-
-                                    Dim ddbCustom As New dbiCustomArea
+                        ' Each occurrence starts on its day at ObjectStartDate's time of day and
+                        ' lasts from ObjectStartDate to ObjectEndDate, so a 22:00 to 02:00 closure
+                        ' runs into the next day. AddCustomArea drops occurrences that fall outside
+                        ' the displayed dates.
+                        For Each dteToday As DateTime In objRc.GetRecurrenceDates()
+                            Dim ddbCustom As New dbiCustomArea
+                            Select Case objRc.RecurrenceType
+                                Case RecurrenceTypes.Daily
                                     ddbCustom.BackColor = RecurrenceDailyColor
-                                    ddbCustom.DeadZone = False
-                                    ' Each occurrence takes its date from the recurrence and its
-                                    ' time of day from ObjectStartDate and ObjectEndDate. For
-                                    ' example, a 13:00 to 15:30 closure on 4 Mar runs from 4 Mar
-                                    ' 13:00 to 4 Mar 15:30.
-                                    ddbCustom.Start = dteToday.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.End = dteToday.Date.AddMilliseconds(objRc.ObjectEndDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.Tag = objRc
-                                    ' AddCustomArea drops occurrences that fall outside the
-                                    ' displayed dates, so the whole recurrence range can be
-                                    ' generated here.
-                                    Me.AddCustomArea(ddbCustom)
-                                Next
-                            Case RecurrenceTypes.Monthly
-                                Dim intDaysDiff As Long = DateAndTime.DateDiff(DateInterval.Month, objRc.RecurringStartDate, objRc.RecurringEndDate)
-
-                                For i As Long = 0 To intDaysDiff Step objRc.Frequency
-                                    ' AddMonths keeps the start day where the month allows and
-                                    ' otherwise uses the month's last day. For example, 31 Jan
-                                    ' plus one month gives 28 or 29 Feb. With Frequency 2, a
-                                    ' January start gives January, March, May and so on.
-                                    Dim dteToday As DateTime = objRc.RecurringStartDate.AddMonths(i)
-
-                                    Dim ddbCustom As New dbiCustomArea
+                                Case RecurrenceTypes.Monthly
                                     ddbCustom.BackColor = RecurrenceMonthlyColor
-                                    ddbCustom.DeadZone = False
-                                    ddbCustom.Start = dteToday.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.End = dteToday.Date.AddMilliseconds(objRc.ObjectEndDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.Tag = objRc
-                                    Me.AddCustomArea(ddbCustom)
-
-                                Next
-                            Case RecurrenceTypes.Weekly
-                                Dim dteDates As New List(Of DateTime)
-                                dteDates = Me.MainSELLEREXObjects.FixedDates(objRc.RecurringStartDate, objRc.RecurringEndDate, objRc.Frequency, objRc.DaysOfWeek)
-                                For Each Date_ As DateTime In dteDates
-                                    Dim ddbCustom As New dbiCustomArea
+                                Case RecurrenceTypes.Weekly
                                     ddbCustom.BackColor = RecurrenceWeeklyColor
-                                    ddbCustom.DeadZone = False
-                                    ddbCustom.Start = Date_.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.End = Date_.Date.AddMilliseconds(objRc.ObjectEndDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.Tag = objRc
-                                    Me.AddCustomArea(ddbCustom)
-                                Next
-                            Case RecurrenceTypes.Custom
-                                Dim dteDates As New List(Of DateTime)
-                                For Each Date_ As DateTime In dteDates
-                                    Dim ddbCustom As New dbiCustomArea
+                                Case RecurrenceTypes.Custom
                                     ddbCustom.BackColor = RecurrenceCustomColor
-                                    ddbCustom.DeadZone = False
-                                    ddbCustom.Start = Date_.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.End = Date_.Date.AddMilliseconds(objRc.ObjectEndDate.TimeOfDay.TotalMilliseconds)
-                                    ddbCustom.Tag = objRc
-                                    Me.AddCustomArea(ddbCustom)
-                                Next
-                        End Select
+                            End Select
+                            ddbCustom.DeadZone = False
+                            ddbCustom.Start = dteToday.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
+                            ddbCustom.End = ddbCustom.Start.AddSeconds(DateDiff(DateInterval.Second, objRc.ObjectStartDate, objRc.ObjectEndDate))
+                            ddbCustom.Tag = objRc
+                            Me.AddCustomArea(ddbCustom)
+                        Next
                     End If
 
                 End If

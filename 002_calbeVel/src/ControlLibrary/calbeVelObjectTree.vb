@@ -86,7 +86,7 @@ Public Class calbeVelObjectTree
 
         ' The match is on the exact runtime type name, so a subclass of these types, or any other
         ' type, falls to Case Else and the tree is left unchanged. Each branch shows the children
-        ' of the object passed in, not the object itself.
+        ' of the object passed in, not the object itself, in place of what was shown.
         Select Case myType
             Case GetType(objSELLEREXObjects).ToString
                 DisplayWarehouse(calbeVelObject)
@@ -105,6 +105,7 @@ Public Class calbeVelObjectTree
 #Region " Tree "
 
     Private Sub DisplayWarehouse(ByRef calbeVelObjectsToDisplay As objSELLEREXObjects)
+        Me.dbiListTree.Items.Clear()
         'I'm just going to display a bunch of nodes representing Warehouses
 
         Me.dbiListTree.TitleText = "Warehouse"
@@ -177,6 +178,7 @@ Public Class calbeVelObjectTree
     End Sub
 
     Private Sub DisplayLoadingDocks(ByRef WarehouseToDisplay As objWarehouse)
+        Me.dbiListTree.Items.Clear()
 
         ' The docks of this one warehouse become the root entries. Its description appears only in
         ' the title.
@@ -222,6 +224,7 @@ Public Class calbeVelObjectTree
     End Sub
 
     Private Sub DisplayShipments(ByRef LoadingDockToDisplay As objLoadingDock)
+        Me.dbiListTree.Items.Clear()
         'I need to display all of the Shipments on this LoadingDock
 
         Me.dbiListTree.TitleText = "Warehouse: " _
@@ -265,6 +268,7 @@ Public Class calbeVelObjectTree
     ''' loading dock, looked up by LoadingDockID.
     ''' </summary>
     Private Sub DisplayOrderHeaders(ByRef ShipmentToDisplay As objShipment)
+        Me.dbiListTree.Items.Clear()
         'I need to display all of the OrderHeaders & OrderDetails On this Shipment
         Me.dbiListTree.TitleText = "Loading Dock " _
         & ParentSELLEREXObject.GetLoadingDockFromGUID(ShipmentToDisplay.LoadingDockID).Description & vbCrLf _
