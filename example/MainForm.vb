@@ -73,11 +73,13 @@ Public Class MainForm
         AddHandler Report.reportLineDblClick, Sub(sender, e) If e.NodeTagObject IsNot Nothing Then ShowDetail(e.NodeTagObject)
 
         Dim tabs As New TabControl With {.Dock = DockStyle.Fill}
-        ' Each control shows the other's changes once its tab is chosen.
+        ' Each control shows the other's changes once its tab is chosen, and so do the choice lists.
         AddHandler tabs.SelectedIndexChanged,
             Sub()
                 If tabs.SelectedTab.Contains(Schedule) Then Schedule.DataRefresh()
                 If tabs.SelectedTab.Contains(DayView) Then DayView.DataRefresh()
+                If tabs.SelectedTab.Contains(DockChoice) Then Refill(DockChoice, Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).Select(Function(d) d.Description))
+                If tabs.SelectedTab.Contains(WarehouseChoice) Then Refill(WarehouseChoice, Model.Warehouses.Select(Function(w) w.Description))
             End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
         tabs.TabPages.Add(Page("Day view", DayView, Bar(warehouseDay, DockChoice, dockDates)))
@@ -97,6 +99,14 @@ Public Class MainForm
         tab.Controls.AddRange(controls)
         Return tab
     End Function
+
+    ''' <summary>Fills a choice list with the model's names, keeping the chosen one where it is still there.</summary>
+    Private Shared Sub Refill(ByVal choice As ComboBox, ByVal names As IEnumerable(Of String))
+        Dim chosen = choice.SelectedItem
+        choice.Items.Clear()
+        choice.Items.AddRange(names.ToArray())
+        choice.SelectedIndex = Math.Min(choice.Items.Count - 1, Math.Max(0, choice.Items.IndexOf(chosen)))
+    End Sub
 
     Public Function ChosenDock() As objLoadingDock
         Return Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).ElementAt(DockChoice.SelectedIndex)
@@ -195,6 +205,8 @@ Module Program
     ''' <summary>mono Example.exe [CONNECTION-STRING]; the default is the SQL Server stand-in on 127.0.0.1,14330.</summary>
     Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
+        ' An error in an event, such as a value the detail dialog can't take, is shown and the user goes on.
+        AddHandler Application.ThreadException, Sub(sender, e) MessageBox.Show(e.Exception.Message & If(e.Exception.InnerException Is Nothing, "", vbNewLine & e.Exception.InnerException.Message), "calbeVel example")
         Application.Run(New MainForm(If(args.Length > 0, args(0), MainForm.DefaultConnectionString)))
     End Sub
 End Module

@@ -136,6 +136,19 @@ Public Class ExampleTests
         Assert.Equal({"Cold chain truck", "Ice cream dispatch"}, day.Appointments.Select(Function(a) a.Text).OrderBy(Function(t) t))
     End Sub
 
+    <Fact>
+    Public Sub DayView_DockListIsRefilledWhenItsTabIsChosenAfterADockIsDeleted()
+        Choose(form.Model.Warehouses(0).LoadingDocks(1), "LoadingDock: North Dock 2", "Delete LoadingDock")
+        PumpUntil(Function() server.LoadedModel().Warehouses(0).LoadingDocks.Count = 2, "the dock was not deleted")
+        Dim tabs = CType(form.Controls(0), TabControl)
+        tabs.SelectedIndex = 1
+        Assert.Equal({"North Dock 1", "North Dock 3", "South Dock 1", "South Dock 2"}, form.DockChoice.Items.Cast(Of String))
+        form.DockChoice.SelectedIndex = 3
+        tabs.TabPages(1).Controls.OfType(Of FlowLayoutPanel).Single().Controls.OfType(Of Button).Last().PerformClick()
+        Dim day = Inner(Of Dbi.WinControl.DayView.dbiDayView)(form.DayView, "DbiDayView1")
+        Assert.Equal(Enumerable.Repeat(form.Model.Warehouses(1).LoadingDocks(1).LoadingDockID.ToString, 3), day.ColumnTypes.Select(Function(c) c.LocationID))
+    End Sub
+
     Private Function Item(ByVal items As ToolStripItemCollection, ByVal ParamArray path() As String) As ToolStripItem
         Dim found = items.OfType(Of ToolStripItem).First(Function(i) i.Text = path(0))
         Return If(path.Length = 1, found, Item(CType(found, ToolStripMenuItem).DropDownItems, path.Skip(1).ToArray()))

@@ -320,15 +320,19 @@ Namespace Dbi.WinControl.DayView
                     g.Restore(state)
                 Next
             End Using
+            ' Appointments, like the areas, are clipped to the grid; all-day ones stay in their strip.
+            Dim grid As New Rectangle(TimeWidth, GridTop, Math.Max(0, Width - TimeWidth), Math.Max(0, Height - GridTop))
             For Each appointment In Appointments
                 Dim box = BoundsOf(appointment)
                 If box.IsEmpty Then Continue For
+                If appointment.AllDayEvent Then g.ResetClip() Else g.SetClip(grid)
                 Using fill As New SolidBrush(AppointmentBackColor), border As New Pen(AppointmentBorderColor)
                     g.FillRectangle(fill, box)
                     g.DrawRectangle(border, box)
                 End Using
                 TextRenderer.DrawText(g, appointment.Start.ToString("HH:mm") & " " & appointment.Text, Font, box, AppointmentForeColor, TextFormatFlags.WordBreak)
             Next
+            g.ResetClip()
             If dragging AndAlso dragFrom <> dragTo Then
                 Using ghost As New Pen(Color.Black) With {.DashStyle = Drawing2D.DashStyle.Dash}
                     g.DrawRectangle(ghost, Math.Min(dragFrom.X, dragTo.X), Math.Min(dragFrom.Y, dragTo.Y), Math.Abs(dragTo.X - dragFrom.X) + 1, Math.Abs(dragTo.Y - dragFrom.Y) + 1)
@@ -358,6 +362,12 @@ Namespace Dbi.WinControl.DayView
                 hover = over
                 RaiseEvent AppointmentMouseOver(Me, New AppointmentMouseOverEventArgs With {.Appointment = over})
             End If
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            hover = Nothing
+            RaiseEvent AppointmentMouseOver(Me, New AppointmentMouseOverEventArgs)
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)

@@ -123,7 +123,7 @@ Namespace Dbi.WinControl.List
         ''' <summary>Every row with its indent and bounds, children after their parent.</summary>
         Private Function Rows() As List(Of Tuple(Of dbiNodeItem, Integer, Rectangle))
             Dim found As New List(Of Tuple(Of dbiNodeItem, Integer, Rectangle))
-            Dim top = If(DisplayTitle, TitleHeight, 0) + If(DisplayHeader AndAlso Columns.Count > 0, HeaderHeight, 0)
+            Dim top = If(DisplayTitle, TitleHeight, 0) + If(DisplayHeader AndAlso Columns.Count > 0, HeaderRowHeight, 0)
             Dim add As Action(Of NodeItemCollection, Integer) = Nothing
             add = Sub(nodes, indent)
                       For Each node In nodes
@@ -142,6 +142,13 @@ Namespace Dbi.WinControl.List
         Private ReadOnly Property TitleHeight As Integer
             Get
                 Return (TitleText.Split(ControlChars.Lf).Length) * TitleFont.Height + 6
+            End Get
+        End Property
+
+        ''' <summary>HeaderHeight, or more where a heading needs more lines in its column's width.</summary>
+        Private ReadOnly Property HeaderRowHeight As Integer
+            Get
+                Return Columns.Select(Function(c) TextRenderer.MeasureText(c.Text, If(HeaderFont, Font), New Size(c.Width, 0), TextFormatFlags.WordBreak).Height + 4).Concat({HeaderHeight}).Max()
             End Get
         End Property
 
@@ -191,10 +198,10 @@ Namespace Dbi.WinControl.List
             If DisplayHeader AndAlso Columns.Count > 0 Then
                 Dim left = 2
                 Using brush As New SolidBrush(HeaderBackColor)
-                    g.FillRectangle(brush, 0, top, Width, HeaderHeight)
+                    g.FillRectangle(brush, 0, top, Width, HeaderRowHeight)
                 End Using
                 For Each column In Columns
-                    TextRenderer.DrawText(g, column.Text, If(HeaderFont, Font), New Rectangle(left, top, column.Width, HeaderHeight), HeaderForeColor, TextFormatFlags.VerticalCenter)
+                    TextRenderer.DrawText(g, column.Text, If(HeaderFont, Font), New Rectangle(left, top, column.Width, HeaderRowHeight), HeaderForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak)
                     left += column.Width
                 Next
             End If

@@ -464,7 +464,8 @@ Namespace Dbi.WinControl.Schedule
             Next
             For Each bar In row.TimeBars
                 Dim box As New Rectangle(XOf(bar.Start), top + 3, Math.Max(2, XOf(bar.End) - XOf(bar.Start)), RowHeight - 7)
-                Dim fill = If(bar Is selectedBar, BarSelectBackColor, If(bar.BackColorTo.IsEmpty, TimeBarBackColor, bar.BackColorTo))
+                ' A selected bar keeps its own fill where no selection colour is set.
+                Dim fill = If(bar Is selectedBar AndAlso Not BarSelectBackColor.IsEmpty, BarSelectBackColor, If(bar.BackColorTo.IsEmpty, TimeBarBackColor, bar.BackColorTo))
                 Using brush As New SolidBrush(fill), border As New Pen(TimeBarBorderColor, If(bar Is selectedBar, 2, 1))
                     g.FillRectangle(brush, box)
                     g.DrawRectangle(border, box)
