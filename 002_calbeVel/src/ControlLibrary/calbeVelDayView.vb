@@ -404,25 +404,13 @@ Partial Public Class calbeVelDayView
                             ddbCustom.End = objGe.DateEnd
                             ddbCustom.LocationID = objLd.LoadingDockID.ToString
                             ' A generic exception carries either a dock exception or a recurrence.
-                            ' Only the recurrence case picks its colour by recurrence type, and
-                            ' unknown types fall back to the daily colour.
+                            ' Only the recurrence case picks its colour by recurrence type.
                             If Not objGe.objLoadingDockException Is Nothing Then
                                 ddbCustom.BackColor = ExceptionColor
                                 ddbCustom.Tag = objGe.objLoadingDockException
                             Else
                                 ddbCustom.Tag = objGe.objRecurrence
-                                Select Case objGe.objRecurrence.RecurrenceType
-                                    Case RecurrenceTypes.Daily
-                                        ddbCustom.BackColor = RecurrenceDailyColor
-                                    Case RecurrenceTypes.Weekly
-                                        ddbCustom.BackColor = RecurrenceWeeklyColor
-                                    Case RecurrenceTypes.Monthly
-                                        ddbCustom.BackColor = RecurrenceMonthlyColor
-                                    Case RecurrenceTypes.Custom
-                                        ddbCustom.BackColor = RecurrenceCustomColor
-                                    Case Else
-                                        ddbCustom.BackColor = RecurrenceDailyColor
-                                End Select
+                                ddbCustom.BackColor = RecurrenceColor(objGe.objRecurrence.RecurrenceType)
                             End If
                             DbiDayView1.CustomAreas.Add(ddbCustom)
                         Next
@@ -560,16 +548,7 @@ Partial Public Class calbeVelDayView
                         ' the displayed dates.
                         For Each dteToday As DateTime In objRc.GetRecurrenceDates()
                             Dim ddbCustom As New dbiCustomArea
-                            Select Case objRc.RecurrenceType
-                                Case RecurrenceTypes.Daily
-                                    ddbCustom.BackColor = RecurrenceDailyColor
-                                Case RecurrenceTypes.Monthly
-                                    ddbCustom.BackColor = RecurrenceMonthlyColor
-                                Case RecurrenceTypes.Weekly
-                                    ddbCustom.BackColor = RecurrenceWeeklyColor
-                                Case RecurrenceTypes.Custom
-                                    ddbCustom.BackColor = RecurrenceCustomColor
-                            End Select
+                            ddbCustom.BackColor = RecurrenceColor(objRc.RecurrenceType)
                             ddbCustom.DeadZone = False
                             ddbCustom.Start = dteToday.Date.AddMilliseconds(objRc.ObjectStartDate.TimeOfDay.TotalMilliseconds)
                             ddbCustom.End = ddbCustom.Start.AddSeconds(DateDiff(DateInterval.Second, objRc.ObjectStartDate, objRc.ObjectEndDate))
@@ -674,6 +653,22 @@ Partial Public Class calbeVelDayView
         DbiDayView1.Tasks.Clear()
         DbiDayView1.TitleText = ""
     End Sub
+
+    ''' <summary>
+    ''' The colour of a recurrence's areas by its type; unknown types fall back to the daily colour.
+    ''' </summary>
+    Private Function RecurrenceColor(ByVal RecurrenceType As RecurrenceTypes) As Color
+        Select Case RecurrenceType
+            Case RecurrenceTypes.Weekly
+                Return RecurrenceWeeklyColor
+            Case RecurrenceTypes.Monthly
+                Return RecurrenceMonthlyColor
+            Case RecurrenceTypes.Custom
+                Return RecurrenceCustomColor
+            Case Else
+                Return RecurrenceDailyColor
+        End Select
+    End Function
 
     Private Sub AddCustomArea(ByRef CustomAreaToAdd As dbiCustomArea)
         'decide if this custom area should be added
