@@ -40,8 +40,7 @@ Public Class MainForm
 
         Dim warehouseDay As New Button With {.Text = "Warehouses on the day", .AutoSize = True}
         Dim dockDates As New Button With {.Text = "Dock over three days", .AutoSize = True}
-        DockChoice.Items.AddRange(Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).Select(Function(d) d.Description).ToArray())
-        DockChoice.SelectedIndex = 0
+        RefillChoices()
         AddHandler warehouseDay.Click, Sub() DayView.SetWarehouseDetails(Model, Model.Warehouses, Model.LoadDateStart.Date, Nothing, Rules)
         AddHandler dockDates.Click, Sub() DayView.SetLoadingDockDetails(Model, ChosenDock(), Model.LoadDateStart.Date, Model.LoadDateStart.Date.AddDays(2), Rules)
         DayView.SetWarehouseDetails(Model, Model.Warehouses, Model.LoadDateStart.Date, Nothing, Rules)
@@ -66,8 +65,6 @@ Public Class MainForm
         Dim showReport As New Button With {.Text = "Show report", .AutoSize = True}
         ReportChoice.Items.AddRange({"Daily shipments by warehouse", "Daily sign-in sheet", "Projected inbound shipments"})
         ReportChoice.SelectedIndex = 0
-        WarehouseChoice.Items.AddRange(Model.Warehouses.Select(Function(w) w.Description).ToArray())
-        WarehouseChoice.SelectedIndex = 0
         ReportDate.Value = Model.LoadDateStart.Date
         AddHandler showReport.Click, Sub() LoadReport()
         AddHandler Report.reportLineDblClick, Sub(sender, e) If e.NodeTagObject IsNot Nothing Then ShowDetail(e.NodeTagObject)
@@ -78,8 +75,7 @@ Public Class MainForm
             Sub()
                 If tabs.SelectedTab.Contains(Schedule) Then Schedule.DataRefresh()
                 If tabs.SelectedTab.Contains(DayView) Then DayView.DataRefresh()
-                If tabs.SelectedTab.Contains(DockChoice) Then Refill(DockChoice, Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).Select(Function(d) d.Description))
-                If tabs.SelectedTab.Contains(WarehouseChoice) Then Refill(WarehouseChoice, Model.Warehouses.Select(Function(w) w.Description))
+                If tabs.SelectedTab.Contains(DockChoice) OrElse tabs.SelectedTab.Contains(WarehouseChoice) Then RefillChoices()
             End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
         tabs.TabPages.Add(Page("Day view", DayView, Bar(warehouseDay, DockChoice, dockDates)))
@@ -100,9 +96,15 @@ Public Class MainForm
         Return tab
     End Function
 
+    ''' <summary>Fills the dock and warehouse lists from the model.</summary>
+    Private Sub RefillChoices()
+        Refill(DockChoice, Model.Warehouses.SelectMany(Function(w) w.LoadingDocks).Select(Function(d) d.Description))
+        Refill(WarehouseChoice, Model.Warehouses.Select(Function(w) w.Description))
+    End Sub
+
     ''' <summary>Fills a choice list with the model's names, keeping the chosen one where it is still there.</summary>
     Private Shared Sub Refill(ByVal choice As ComboBox, ByVal names As IEnumerable(Of String))
-        Dim chosen = choice.SelectedItem
+        Dim chosen = choice.Text
         choice.Items.Clear()
         choice.Items.AddRange(names.ToArray())
         choice.SelectedIndex = Math.Min(choice.Items.Count - 1, Math.Max(0, choice.Items.IndexOf(chosen)))
