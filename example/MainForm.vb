@@ -75,6 +75,7 @@ Public Class MainForm
             Sub()
                 If tabs.SelectedTab.Contains(Schedule) Then Schedule.DataRefresh()
                 If tabs.SelectedTab.Contains(DayView) Then DayView.DataRefresh()
+                If tabs.SelectedTab.Contains(Tree) Then Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
                 If tabs.SelectedTab.Contains(DockChoice) OrElse tabs.SelectedTab.Contains(WarehouseChoice) Then RefillChoices()
             End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
@@ -172,6 +173,8 @@ Public Class MainForm
                 Dim line As New objOrderDetail(Model)
                 line.OrderID = e.argsOrderHeader.OrderID
                 line.LineNumber = e.argsOrderHeader.OrderDetails.Count + 1
+                ' The line's menu shows its cargo type, and is where the user changes it.
+                line.CargoTypeID = Model.CargoTypes.Values(0).CargoID
                 line.AddNew(e.argsOrderHeader)
                 Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
             End Sub

@@ -227,6 +227,10 @@ Public Class ExampleTests
         form.TreeMenu.Close()
         PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 2, "the order line was not added")
         Assert.Equal({"1", "2"}, orders().Single().Items.Select(Function(n) n.Text))
+        ' The new line's menu opens with a cargo type chosen, where the user changes it.
+        Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(orders().Single().Items(1), MouseButtons.Right))
+        Assert.Equal(form.Model.CargoTypes.Values(0).Description, CType(Item(form.TreeMenu.Items, "Order Detail: 2", "Cargo Type"), ToolStripMenuItem).DropDownItems.OfType(Of ToolStripComboBox).Single().ComboBox.SelectedItem)
+        form.TreeMenu.Close()
 
         Raise(tree, "NodeClick", New Dbi.WinControl.NodeClickEventArgs(orders().Single().Items(0), MouseButtons.Right))
         Item(form.TreeMenu.Items, "Order Detail: 1", "Delete Order Detail").PerformClick()
@@ -234,6 +238,18 @@ Public Class ExampleTests
         PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 1, "the order line was not deleted")
         PumpUntil(Function() orders().Single().Items.Count = 1, "the tree still shows the deleted line")
         Assert.Equal("2", orders().Single().Items.Single().Text)
+    End Sub
+
+    <Fact>
+    Public Sub ObjectTree_IsReloadedWhenItsTabIsChosenAfterAShipmentIsDeleted()
+        Dim flour = form.Model.Warehouses(0).LoadingDocks(1).Shipments.First(Function(s) s.Description = "Flour delivery")
+        Choose(flour, "Shipment: Flour delivery", "Delete Shipment")
+        PumpUntil(Function() Saved("Flour delivery") Is Nothing, "the shipment was not deleted")
+        CType(form.Controls(0), TabControl).SelectedIndex = 2
+        Dim tree = Inner(Of Dbi.WinControl.List.dbiList)(form.Tree, "dbiListTree")
+        Dim shipments = tree.Items.SelectMany(Function(w) w.Items).SelectMany(Function(d) d.Items).Select(Function(s) s.Text).ToList()
+        Assert.Contains("Cold chain truck", shipments)
+        Assert.DoesNotContain("Flour delivery", shipments)
     End Sub
 
     Private Function Field(Of T As Control)(ByVal dialog As Form, ByVal propertyName As String) As T

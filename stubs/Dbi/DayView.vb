@@ -225,9 +225,10 @@ Namespace Dbi.WinControl.DayView
             End Set
         End Property
 
-        ''' <summary>Scrolls so that the given minute of the day is at the top.</summary>
+        ''' <summary>Scrolls so that the given minute of the day is at the top, or TimeEnd at the grid's bottom.</summary>
         Public Sub ShowTime(ByVal minutes As Double)
-            scrollMinutes = Math.Max(0, CInt(minutes) - TimeStart)
+            Dim shown = (Height - GridTop) * TimeIncrement \ SlotHeight
+            scrollMinutes = Math.Max(0, Math.Min(CInt(minutes), TimeEnd - shown) - TimeStart)
             Invalidate()
         End Sub
 
@@ -260,6 +261,13 @@ Namespace Dbi.WinControl.DayView
         Private Function YOf(ByVal moment As Date) As Integer
             Return GridTop + CInt((moment.TimeOfDay.TotalMinutes - TimeStart - scrollMinutes) * SlotHeight / TimeIncrement)
         End Function
+
+        ''' <summary>The y of TimeEnd: no slot lies below it.</summary>
+        Private ReadOnly Property GridBottom As Integer
+            Get
+                Return GridTop + (TimeEnd - TimeStart - scrollMinutes) * SlotHeight \ TimeIncrement
+            End Get
+        End Property
 
         Private Function MomentAt(ByVal column As Integer, ByVal y As Integer) As Date
             Dim minutes = TimeStart + scrollMinutes + (y - GridTop) * TimeIncrement / SlotHeight
@@ -307,12 +315,14 @@ Namespace Dbi.WinControl.DayView
                     Dim left = TimeWidth + (index - HorzScrollValue) * ColumnWidth
                     TextRenderer.DrawText(g, columns(index).Item1, If(HeaderFont, Font), New Rectangle(left, TitleHeight, ColumnWidth, HeaderHeight), HeaderForeColor)
                     g.DrawLine(separator, left, TitleHeight, left, Height)
-                    ' An area without a LocationID belongs to every column; areas are clipped to the grid.
+                    ' An area without a LocationID belongs to every column; areas are clipped to the grid, and
+                    ' one that runs past the column's day is shaded from the day's start or to its end.
                     Dim state = g.Save()
                     g.SetClip(New Rectangle(left, GridTop, ColumnWidth, Math.Max(0, Height - GridTop)))
                     For Each area In CustomAreas.Where(Function(a) InColumn(columns(index), a.Start, a.End, If(String.IsNullOrEmpty(a.LocationID), columns(index).Item3, a.LocationID)))
-                        Dim top = If(area.Start.Date < columns(index).Item2, GridTop, YOf(area.Start))
-                        Dim bottom = If(area.End.Date > columns(index).Item2, Height, YOf(area.End))
+                        Dim dayStart = YOf(columns(index).Item2)
+                        Dim top = If(area.Start.Date < columns(index).Item2, dayStart, YOf(area.Start))
+                        Dim bottom = If(area.End.Date > columns(index).Item2, dayStart + 1440 * SlotHeight \ TimeIncrement, YOf(area.End))
                         Using shade As New SolidBrush(Color.FromArgb(160, area.BackColor))
                             g.FillRectangle(shade, left + 1, top, ColumnWidth - 2, Math.Max(1, bottom - top))
                         End Using
@@ -343,7 +353,7 @@ Namespace Dbi.WinControl.DayView
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             Focus()
-            If e.Button <> MouseButtons.Left OrElse e.Y < GridTop OrElse ColumnAt(e.X) < 0 Then Return
+            If e.Button <> MouseButtons.Left OrElse e.Y < GridTop OrElse e.Y >= GridBottom OrElse ColumnAt(e.X) < 0 Then Return
             dragFrom = e.Location
             dragTo = e.Location
             dragging = True
