@@ -45,8 +45,8 @@ Public Class MainForm
         AddHandler dockDates.Click, Sub() DayView.SetLoadingDockDetails(Model, ChosenDock(), Model.LoadDateStart.Date, Model.LoadDateStart.Date.AddDays(2), Rules)
         DayView.SetWarehouseDetails(Model, Model.Warehouses, Model.LoadDateStart.Date, Nothing, Rules)
 
-        Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
-        AddHandler TreeMenu.cmUpdatedData, Sub() Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
+        ReloadTree()
+        AddHandler TreeMenu.cmUpdatedData, Sub() ReloadTree()
         AddHandler Tree.NodeClickWarehouse, Sub(ByRef warehouse) DetailList.LoadWarehouseDetail(warehouse)
         AddHandler Tree.NodeClickLoadingDock, Sub(ByRef dock, button) DetailList.LoadLoadingDockDetail(dock)
         AddHandler Tree.NodeClickShipment, Sub(ByRef shipment, button) DetailList.LoadShipmentDetail(shipment)
@@ -75,7 +75,7 @@ Public Class MainForm
             Sub()
                 If tabs.SelectedTab.Contains(Schedule) Then Schedule.DataRefresh()
                 If tabs.SelectedTab.Contains(DayView) Then DayView.DataRefresh()
-                If tabs.SelectedTab.Contains(Tree) Then Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
+                If tabs.SelectedTab.Contains(Tree) Then ReloadTree()
                 If tabs.SelectedTab.Contains(DockChoice) OrElse tabs.SelectedTab.Contains(WarehouseChoice) Then RefillChoices()
             End Sub
         tabs.TabPages.Add(Page("Schedule", Schedule))
@@ -109,6 +109,11 @@ Public Class MainForm
         choice.Items.Clear()
         choice.Items.AddRange(names.ToArray())
         choice.SelectedIndex = Math.Min(choice.Items.Count - 1, Math.Max(0, choice.Items.IndexOf(chosen)))
+    End Sub
+
+    ''' <summary>Shows the whole model in the tree, in place of what it showed.</summary>
+    Private Sub ReloadTree()
+        Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
     End Sub
 
     Public Function ChosenDock() As objLoadingDock
@@ -166,7 +171,7 @@ Public Class MainForm
                 Dim order As New objOrderHeader(Model)
                 order.ShipmentID = e.argsShipment.ShipmentID
                 order.AddNew(e.argsShipment)
-                Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
+                ReloadTree()
             End Sub
         AddHandler objectMenu.cmOrderHeaderAddOrderDetailClicked,
             Sub(sender, e)
@@ -176,7 +181,7 @@ Public Class MainForm
                 ' The line's menu shows its cargo type, and is where the user changes it.
                 line.CargoTypeID = Model.CargoTypes.Values(0).CargoID
                 line.AddNew(e.argsOrderHeader)
-                Tree.LoadObject(Model, UserInterface.UIDetails.enumTreeLevel.All, Model)
+                ReloadTree()
             End Sub
     End Sub
 
