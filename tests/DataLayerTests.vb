@@ -68,6 +68,7 @@ Public Class DataLayerTests
             Assert.Equal({frozen.CargoID}, loadedDock.CargoTypes)
             Dim loadedShipment = loadedDock.Shipments.Single()
             Assert.Equal(#1/3/2024 9:30:00 AM#, loadedShipment.SchedEndTime)
+            Assert.Equal(ShipmentTypes.Outbound, loadedShipment.ShipmentType)
             Dim loadedLine = loadedShipment.OrderHeaders.Single().OrderDetails.Single()
             Assert.Equal(2.5, loadedLine.Quantity)
             Assert.Equal("Frozen", loaded.GetCargoDescripFromID(loadedLine.CargoTypeID))
@@ -82,6 +83,78 @@ Public Class DataLayerTests
         outOfRange.LoadAllData(#2/1/2024#, #2/29/2024#)
         Assert.Empty(outOfRange.Warehouses.Single().LoadingDocks.Single().Shipments)
         Assert.Equal(#2/1/2024#, outOfRange.LoadDateStart)
+
+        ' A shipment that starts before the range and ends after it is loaded with its order.
+        Dim spanned = server.NewModel()
+        spanned.LoadAllData(#1/3/2024 8:30:00 AM#, #1/3/2024 9:00:00 AM#)
+        Assert.Equal(2.5, spanned.Warehouses.Single().LoadingDocks.Single().Shipments.Single().OrderHeaders.Single().OrderDetails.Single().Quantity)
+    End Sub
+
+    <Fact>
+    Public Sub LoadingAgain_LeavesOutWhatWasDeletedInTheDatabase()
+        Dim models = {server.LoadedModel(), server.LoadedModel(Databinding.DataBindingMethods.Standard)}
+        line.Remove(order)
+        For Each loaded In models
+            loaded.LoadAllData()
+            Assert.Empty(loaded.Warehouses.Single().LoadingDocks.Single().Shipments.Single().OrderHeaders.Single().OrderDetails)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LoadAllData_ReportsAFailedOrderQuery_AndChangesAreSavedAfterIt()
+        Dim mapped = server.NewModel()
+        mapped.SELLEREXDatabinding.cmapOrderHeaders.Mapping.Add("ShipmentID", "NoSuchColumn")
+        Assert.ThrowsAny(Of Exception)(Sub() mapped.LoadAllData())
+        Dim south As New objWarehouse(mapped)
+        south.AddNew()
+        south.Location = "Quay 9"
+        Assert.Equal("Quay 9", Reloaded().GetWarehouseFromGUID(south.WarehouseID).Location)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnMappings_LoadSaveAndDeleteThroughColumnsNamedOtherwise()
+        Using renamed As New StandInServer("tests/RenamedColumns.sql")
+            Dim mapped = renamed.NewModel()
+            mapped.SELLEREXDatabinding.cmapWarehouses.Mapping.Add("Location", "Site")
+            mapped.SELLEREXDatabinding.cmapOrderHeaders.Mapping.Add("OrderID", "OrderNo")
+            mapped.LoadAllData()
+            Dim south As New objWarehouse(mapped)
+            south.Location = "Quay 4"
+            south.AddNew()
+            Dim bay As New objLoadingDock(mapped)
+            bay.WarehouseID = south.WarehouseID
+            bay.AddNew(south)
+            Dim truck As New objShipment(mapped)
+            truck.LoadingDockID = bay.LoadingDockID
+            truck.SchedStartTime = #1/3/2024 8:00:00 AM#
+            truck.SchedEndTime = #1/3/2024 9:00:00 AM#
+            truck.AddNew(bay)
+            Dim po As New objOrderHeader(mapped)
+            po.ShipmentID = truck.ShipmentID
+            po.AddNew(truck)
+
+            mapped.LoadAllData()
+            Assert.Equal("Quay 4", mapped.Warehouses.Single().Location)
+            Dim loadedTruck = mapped.Warehouses.Single().LoadingDocks.Single().Shipments.Single()
+            Dim loadedPo = loadedTruck.OrderHeaders.Single()
+            Assert.Equal(po.OrderID, loadedPo.OrderID)
+            loadedPo.Remove(loadedTruck)
+            mapped.LoadAllData()
+            Assert.Empty(mapped.Warehouses.Single().LoadingDocks.Single().Shipments.Single().OrderHeaders)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CargoKeys_CanBeRemovedAndAddedAgainBeforeAManualUpdate()
+        Dim dry As New objCargoType(model)
+        dry.Description = "Dry"
+        dry.AddNew()
+        model.SELLEREXDatabinding.AutoUpdateData = False
+        dock.RemoveCargoType(frozen.CargoID)
+        dock.AddCargoType(dry.CargoID)
+        dock.RemoveCargoType(dry.CargoID)
+        model.SELLEREXDatabinding.ManualUpdateDatabases()
+        Assert.Empty(Reloaded().Warehouses.Single().LoadingDocks.Single().CargoTypes)
     End Sub
 
     <Fact>

@@ -301,7 +301,7 @@ Partial Public Class Databinding
             ' Now set up a command to delete a row from the table
             Dim sqldelete As New SqlCommand
             ' Add the primary key as a SQLParameter
-            Dim param2 As New SqlParameter("@" + orderIDColumn, SqlDbType.UniqueIdentifier, 0, "OrderID")
+            Dim param2 As New SqlParameter("@" + orderIDColumn, SqlDbType.UniqueIdentifier, 0, orderIDColumn)
             ' Delete binds only the key, so the other columns do not affect which row is removed.
             sqldelete.Parameters.Add(param2)
             ' Store the sql in the CommandText

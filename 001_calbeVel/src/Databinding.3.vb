@@ -162,8 +162,8 @@ Partial Public Class Databinding
 
     ''' <summary>
     ''' Loads the hierarchy depth-first: each warehouse loads its docks, each dock its shipments,
-    ''' each shipment its order headers, and each header its lines. Only the warehouse table is
-    ''' cleared here; the child tables keep accumulating rows.
+    ''' each shipment its order headers, and each header its lines. LoadAllData clears the tables
+    ''' first; here the child tables gather the rows of each parent in turn.
     ''' </summary>
     Private Function LoadStandardSQL() As List(Of FrameworkObjects.objWarehouse)
 

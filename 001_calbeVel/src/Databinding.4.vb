@@ -96,11 +96,13 @@ Partial Public Class Databinding
 
             Try
                 ' A shipment is loaded when its start or its end falls inside the range, and
-                ' BETWEEN includes both ends. With a range of the 1st to the 3rd, a shipment from
-                ' the 31st to the 2nd is loaded by its end time.
+                ' BETWEEN includes both ends, or when it starts before the range and ends after it.
+                ' With a range of the 1st to the 3rd, a shipment from the 31st to the 2nd is loaded
+                ' by its end time, and one from the 31st to the 4th because it spans the range.
                 Dim strSQL As String = "SELECT * FROM " & GetTableName(GetType(objShipment)) &
                     " WHERE ((" & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN @StartDate AND @EndDate)" &
-                    " OR (" & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate))" &
+                    " OR (" & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate)" &
+                    " OR (" & GetColumnMap(cmapShipments, "SchedStartTime") & " < @StartDate AND " & GetColumnMap(cmapShipments, "SchedEndTime") & " > @EndDate))" &
                     " ORDER BY " & GetColumnMap(cmapShipments, "SchedStartTime")
 
                 ' Each command gets its own connection, which Fill opens and closes itself.
@@ -110,8 +112,7 @@ Partial Public Class Databinding
                 dataadapterShipments = New SqlDataAdapter(cmdShipments)
                 Dim cbdataAdapterShipments As New SqlCommandBuilder(dataadapterShipments)
                 dataadapterShipments.MissingSchemaAction = MissingSchemaAction.AddWithKey
-                ' datatableShipments is not cleared first. Rows already in it stay, and with the
-                ' key added, rows with a matching key are refreshed rather than added twice.
+                ' LoadAllData has cleared datatableShipments, so it holds only this range's rows.
                 dataadapterShipments.Fill(datatableShipments)
             Catch ex As Exception
                 Throw New Exception("Error in Loading Shipments", ex)
@@ -126,7 +127,8 @@ Partial Public Class Databinding
                         " FROM " & TableOrderHeader & " INNER JOIN " & TableShipment &
                             " ON " & TableOrderHeader & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = " & TableShipment & "." & GetColumnMap(cmapShipments, "ShipmentID") &
                         " WHERE ((" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN @StartDate AND @EndDate)" &
-                            " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate))" &
+                            " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate)" &
+                            " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " < @StartDate AND " & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " > @EndDate))" &
                         " ORDER BY " & TableOrderHeader & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID")
                 Dim cmdOrderHeaders As New SqlCommand(strSQL, New SqlConnection(ConnectionString))
                 cmdOrderHeaders.Parameters.AddWithValue("@StartDate", StartDate)
@@ -136,7 +138,7 @@ Partial Public Class Databinding
                 dataadapterOrderHeaders.Fill(datatableOrderHeaders)
                 dcbSQLOrderHeader()
             Catch ex As Exception
-
+                Throw New Exception("Error in Loading Order Headers", ex)
             End Try
 
             Try
@@ -151,7 +153,8 @@ Partial Public Class Databinding
                                 " INNER JOIN " & TableShipment &
                                 " ON " & TableOrderHeader & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = " & TableShipment & "." & GetColumnMap(cmapShipments, "ShipmentID") &
                             " WHERE ((" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN @StartDate AND @EndDate) " &
-                                " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate))" &
+                                " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN @StartDate AND @EndDate)" &
+                                " OR (" & TableShipment & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " < @StartDate AND " & TableShipment & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " > @EndDate))" &
                             " ORDER BY " & TableOrderDetail & "." & GetColumnMap(cmapOrderDetails, "LineNumber")
                 Dim cmdOrderDetails As New SqlCommand(strSQL, New SqlConnection(ConnectionString))
                 cmdOrderDetails.Parameters.AddWithValue("@StartDate", StartDate)
@@ -161,11 +164,11 @@ Partial Public Class Databinding
                 dataadapterOrderDetails.Fill(datatableOrderDetails)
                 dcbSQLOrderDetail()
             Catch ex As Exception
-
+                Throw New Exception("Error in Loading Order Details", ex)
             End Try
 
         Catch ex As Exception
-            ' Failures in the dock, exception, cargo and shipment loads arrive here already
+            ' Failures in the dock, exception, cargo, shipment and order loads arrive here already
             ' wrapped once, so their message sits in the inner exception.
             Throw New Exception("Error in Warehouse SQL Select Statement", ex)
         End Try
@@ -221,7 +224,7 @@ Partial Public Class Databinding
 
             Next
         Catch ex As Exception
-
+            Throw New Exception("Error in Processing Data from adapters", ex)
         End Try
 
         Return LoadedWarehouses

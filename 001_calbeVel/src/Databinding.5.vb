@@ -249,7 +249,9 @@ Partial Public Class Databinding
                 srcb.SourceVersion = DataRowVersion.Current
                 updcom.Parameters.Add(srcb)
             Next
+            ' The WHERE clause has one ? for the key, so only the key's original value is bound.
             For Each datacol In datatableOrderHeaders.Columns
+                If datacol.ColumnName <> colname1 Then Continue For
                 Dim srcb As New OleDbParameter
                 srcb.DbType = GetOLEDBType(datacol.DataType)
                 srcb.Direction = ParameterDirection.Input

@@ -36,9 +36,11 @@ Partial Public Class Databinding
             Next
 
             ' OLE DB binds the ? placeholders by position, not by name, so parameters must be
-            ' added in the order their placeholders appear in the command text. These
-            ' Original-version parameters follow all the SET parameters.
+            ' added in the order their placeholders appear in the command text. The key's
+            ' Original-version parameter, for the one ? of the WHERE clause, follows all the SET
+            ' parameters.
             For Each dc As DataColumn In Me.datatableOrderDetails.Columns
+                If dc.ColumnName <> strColumnMapPK Then Continue For
                 Dim param As OleDb.OleDbParameter = New OleDb.OleDbParameter
                 param.DbType = GetOLEDBType(dc.DataType)
                 param.Direction = ParameterDirection.Input

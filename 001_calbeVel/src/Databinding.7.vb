@@ -102,18 +102,19 @@ Partial Public Class Databinding
             'Load Shipments
             Try
                 ' A shipment is loaded when its scheduled start or its scheduled end falls inside
-                ' the range, and BETWEEN includes both ends. A shipment that starts before
-                ' StartDate and ends after EndDate matches neither test and is not loaded. For
-                ' example, with a range of 1 Jan to 2 Jan, a shipment from 31 Dec to 3 Jan is
-                ' skipped. Date.ToString uses the current culture's format, so the literal inside
-                ' the # marks changes with machine settings.
+                ' the range, and BETWEEN includes both ends, or when it starts before StartDate and
+                ' ends after EndDate. For example, with a range of 1 Jan to 2 Jan, a shipment from
+                ' 31 Dec to 3 Jan is loaded. The dates go as parameters, in the order of the ?
+                ' marks, so no machine's date format reaches the SQL.
                 Dim sQry As String = "SELECT * FROM " & GetTableName(GetType(FrameworkObjects.objShipment)) & " WHERE ((" & _
-                                      GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN #" & StartDate.ToString & _
-                                      "# AND #" & EndDate.ToString & "#) OR (" & _
-                                      GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN #" & StartDate.ToString & _
-                                      "# AND #" & EndDate.ToString & "#)) ORDER BY " & _
+                                      GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN ? AND ?) OR (" & _
+                                      GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN ? AND ?) OR (" & _
+                                      GetColumnMap(cmapShipments, "SchedStartTime") & " < ? AND " & GetColumnMap(cmapShipments, "SchedEndTime") & " > ?)) ORDER BY " & _
                                       GetColumnMap(cmapShipments, "SchedStartTime")
                 dataadapterShipments = New System.Data.OleDb.OleDbDataAdapter(sQry, Me.ConnectionString)
+                For Each RangeDate As Date In {StartDate, EndDate, StartDate, EndDate, StartDate, EndDate}
+                    dataadapterShipments.SelectCommand.Parameters.Add("?", OleDbType.Date).Value = RangeDate
+                Next
                 CommandBuilder = New System.Data.OleDb.OleDbCommandBuilder(dataadapterShipments)
                 dataadapterShipments.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
                 dataadapterShipments.Fill(datatableShipments)
@@ -134,12 +135,14 @@ Partial Public Class Databinding
                                                 " INNER JOIN " & sShipments & " ON " & _
                                                 sOrderHeaders & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = " & sShipments & "." & GetColumnMap(cmapShipments, "ShipmentID") & _
                                                 ") WHERE ((" & _
-                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN #" & StartDate.ToString & _
-                                                "# AND #" & EndDate.ToString & "#) OR (" & _
-                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN #" & StartDate.ToString & _
-                                                "# AND #" & EndDate.ToString & "#)) ORDER BY " & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN ? AND ?) OR (" & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN ? AND ?) OR (" & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " < ? AND " & sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " > ?)) ORDER BY " & _
                                                 sOrderHeaders & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID")
                 dataadapterOrderHeaders = New System.Data.OleDb.OleDbDataAdapter(sQry, Me.ConnectionString)
+                For Each RangeDate As Date In {StartDate, EndDate, StartDate, EndDate, StartDate, EndDate}
+                    dataadapterOrderHeaders.SelectCommand.Parameters.Add("?", OleDbType.Date).Value = RangeDate
+                Next
                 dataadapterOrderHeaders.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
                 dataadapterOrderHeaders.Fill(datatableOrderHeaders)
 
@@ -166,12 +169,14 @@ Partial Public Class Databinding
                                                 ") INNER JOIN " & sShipments & " ON " & _
                                                 sOrderHeaders & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = " & sShipments & "." & GetColumnMap(cmapShipments, "ShipmentID") & _
                                                 " WHERE ((" & _
-                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN #" & StartDate.ToString & _
-                                                "# AND #" & EndDate.ToString & "#) " & " OR (" & _
-                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN #" & StartDate.ToString & _
-                                                "# AND #" & EndDate.ToString & "#)) ORDER BY " & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " BETWEEN ? AND ?) " & " OR (" & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " BETWEEN ? AND ?) OR (" & _
+                                                sShipments & "." & GetColumnMap(cmapShipments, "SchedStartTime") & " < ? AND " & sShipments & "." & GetColumnMap(cmapShipments, "SchedEndTime") & " > ?)) ORDER BY " & _
                                                 sOrderDetails & "." & GetColumnMap(cmapOrderDetails, "LineNumber")
                 dataadapterOrderDetails = New System.Data.OleDb.OleDbDataAdapter(sQry, Me.ConnectionString)
+                For Each RangeDate As Date In {StartDate, EndDate, StartDate, EndDate, StartDate, EndDate}
+                    dataadapterOrderDetails.SelectCommand.Parameters.Add("?", OleDbType.Date).Value = RangeDate
+                Next
                 dataadapterOrderDetails.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
                 dataadapterOrderDetails.Fill(datatableOrderDetails)
                 dcbOLEDBOrderDetail()

@@ -179,7 +179,7 @@ Partial Public Class Databinding
     ''' </summary>
     Public Sub RemoveLoadingDockCargoKey(ByVal CargoTypeID As Guid, ByVal LoadingDockToRemoveFrom As FrameworkObjects.objLoadingDock)
         ' A key row matches only when both the cargo type and the loading dock match.
-        Dim ExistingLoadingDockCargoKeysList = (From dRow As DataRow In datatableLoadingDockCargoKeys.Rows Select dRow Where ((CargoTypeID.Equals(dRow.Field(Of Guid)("CargoTypeID"))) AndAlso (LoadingDockToRemoveFrom.LoadingDockID.Equals(dRow.Field(Of Guid)("LoadingDockID"))))).ToList()
+        Dim ExistingLoadingDockCargoKeysList = (From dRow As DataRow In datatableLoadingDockCargoKeys.Rows Where dRow.RowState <> DataRowState.Deleted Select dRow Where ((CargoTypeID.Equals(dRow.Field(Of Guid)("CargoTypeID"))) AndAlso (LoadingDockToRemoveFrom.LoadingDockID.Equals(dRow.Field(Of Guid)("LoadingDockID"))))).ToList()
 
         If ExistingLoadingDockCargoKeysList.Count > 0 Then
             ' Only the first match is deleted, so any duplicate links for the same pair stay.
@@ -193,7 +193,7 @@ Partial Public Class Databinding
     End Sub
 
     Public Sub AddLoadingDockCargoKey(ByVal CargoTypeID As Guid, ByVal LoadingDockToAddTo As FrameworkObjects.objLoadingDock)
-        Dim ExistingCargoTypeKeysList = (From dRow As DataRow In datatableLoadingDockCargoKeys.Rows Select dRow Where ((CargoTypeID.Equals(dRow.Field(Of Guid)("CargoTypeID"))) AndAlso (LoadingDockToAddTo.LoadingDockID.Equals(dRow.Field(Of Guid)("LoadingDockID"))))).ToList()
+        Dim ExistingCargoTypeKeysList = (From dRow As DataRow In datatableLoadingDockCargoKeys.Rows Where dRow.RowState <> DataRowState.Deleted Select dRow Where ((CargoTypeID.Equals(dRow.Field(Of Guid)("CargoTypeID"))) AndAlso (LoadingDockToAddTo.LoadingDockID.Equals(dRow.Field(Of Guid)("LoadingDockID"))))).ToList()
 
         ' This guard keeps a cargo type linked to a dock at most once. When a link already exists,
         ' nothing is added or saved.

@@ -70,10 +70,10 @@ Partial Public Class Databinding
             Return l_ConnectionObject
         End Get
         Set(ByVal value As Object)
-            ' Only exact SqlConnection or OleDbConnection types are accepted; any other value is
-            ' ignored and nothing changes. An accepted connection also overwrites ConnectionType
-            ' and ConnectionString.
-            If value.GetType Is GetType(SqlConnection) Or value.GetType Is GetType(OleDbConnection) Then
+            ' Only exact SqlConnection or OleDbConnection types are accepted; any other value,
+            ' Nothing included, is ignored and nothing changes. An accepted connection also
+            ' overwrites ConnectionType and ConnectionString.
+            If value IsNot Nothing AndAlso (value.GetType Is GetType(SqlConnection) Or value.GetType Is GetType(OleDbConnection)) Then
                 l_ConnectionObject = value
                 If value.GetType Is GetType(SqlConnection) Then
                     l_ConnectionType = ConnectionTypes.SQLDatabase
@@ -421,11 +421,12 @@ Partial Public Class Databinding
 
     End Sub
     ''' <summary>
-    ''' The objSELLEREXObjects argument is not stored. SELLEREXObjects stays Nothing until the property is
-    ''' set, and objects created by the Get and Load methods receive that value.
+    ''' The objSELLEREXObjects argument becomes SELLEREXObjects, which objects created by the Get
+    ''' and Load methods receive.
     ''' </summary>
     Public Sub New(ByRef objSELLEREXObjects As objSELLEREXObjects, ByVal ConnString As String, ByVal ConnType As ConnectionTypes)
         Me.New()
+        Me.SELLEREXObjects = objSELLEREXObjects
         Me.ConnectionString = ConnString
         Me.ConnectionType = ConnType
     End Sub
@@ -433,8 +434,8 @@ Partial Public Class Databinding
     ''' <param name="StartDateTime">If no dates are passed to the load all data routine, the data is loaded for the entire data set.</param>
     ''' <param name="EndDateTime">If no dates are passed to the load all data routine, the data is loaded for the entire data set.</param>
     Public Function LoadAllData(Optional ByVal StartDateTime As DateTime = Nothing, Optional ByVal EndDateTime As DateTime = Nothing) As List(Of objWarehouse)
-        ' Blocks ObjectPropertyToDatarow while the loaders build objects. The flag is cleared only
-        ' on a normal return, so a loader that throws leaves write-back suppressed.
+        ' Blocks ObjectPropertyToDatarow while the loaders build objects. The flag is cleared
+        ' also when a loader throws, so write-back goes on after a failed load.
         Me.IsLoadingData = True
         ' DateTime = Nothing compares equal to DateTime.MinValue, so an explicit MinValue is also
         ' treated as "no start". Both bounds are widened to the SqlDateTime range so they can be
@@ -442,50 +443,56 @@ Partial Public Class Databinding
         If StartDateTime = Nothing Then StartDateTime = SqlTypes.SqlDateTime.MinValue
         If EndDateTime = Nothing Then EndDateTime = SqlTypes.SqlDateTime.MaxValue
         Dim colWarehouses As New List(Of objWarehouse)
-        ' Only these three tables are cleared. Order, exception, recurrence, cargo and key tables
-        ' keep any rows from earlier loads.
+        ' The tables of the hierarchy are cleared, so rows deleted in the database or outside the
+        ' new range do not come back. The exception, recurrence and cargo loaders clear their own.
         Me.datatableWarehouses.Clear()
         Me.datatableLoadingDocks.Clear()
+        Me.datatableLoadingDockCargoKeys.Clear()
         Me.datatableShipments.Clear()
+        Me.datatableOrderHeaders.Clear()
+        Me.datatableOrderDetails.Clear()
 
-        ' An unknown connection type is handled as SQL, and an unknown binding method as InMemory.
-        ' The Standard and Customized paths ignore the date range.
-        Select Case Me.ConnectionType
-            Case ConnectionTypes.SQLDatabase
-                Select Case Me.DataBindingMethod
-                    Case DataBindingMethods.Standard
-                        colWarehouses = Me.LoadStandardSQL()
-                    Case DataBindingMethods.Customized
-                        colWarehouses = Me.LoadCustomizedSQL()
-                    Case DataBindingMethods.InMemory
-                        colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
-                    Case Else
-                        colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
-                End Select
-            Case ConnectionTypes.OLEDatabase
-                Select Case Me.DataBindingMethod
-                    Case DataBindingMethods.Standard
-                        colWarehouses = Me.LoadStandardOLE()
-                    Case DataBindingMethods.Customized
-                        colWarehouses = Me.LoadCustomizedOLE()
-                    Case DataBindingMethods.InMemory
-                        colWarehouses = Me.LoadInMemoryOLE(StartDateTime, EndDateTime)
-                    Case Else
-                        colWarehouses = Me.LoadInMemoryOLE(StartDateTime, EndDateTime)
-                End Select
-            Case Else
-                Select Case Me.DataBindingMethod
-                    Case DataBindingMethods.Standard
-                        colWarehouses = Me.LoadStandardSQL()
-                    Case DataBindingMethods.Customized
-                        colWarehouses = Me.LoadCustomizedSQL()
-                    Case DataBindingMethods.InMemory
-                        colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
-                    Case Else
-                        colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
-                End Select
-        End Select
-        Me.IsLoadingData = False
+        Try
+            ' An unknown connection type is handled as SQL, and an unknown binding method as InMemory.
+            ' The Standard and Customized paths ignore the date range.
+            Select Case Me.ConnectionType
+                Case ConnectionTypes.SQLDatabase
+                    Select Case Me.DataBindingMethod
+                        Case DataBindingMethods.Standard
+                            colWarehouses = Me.LoadStandardSQL()
+                        Case DataBindingMethods.Customized
+                            colWarehouses = Me.LoadCustomizedSQL()
+                        Case DataBindingMethods.InMemory
+                            colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
+                        Case Else
+                            colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
+                    End Select
+                Case ConnectionTypes.OLEDatabase
+                    Select Case Me.DataBindingMethod
+                        Case DataBindingMethods.Standard
+                            colWarehouses = Me.LoadStandardOLE()
+                        Case DataBindingMethods.Customized
+                            colWarehouses = Me.LoadCustomizedOLE()
+                        Case DataBindingMethods.InMemory
+                            colWarehouses = Me.LoadInMemoryOLE(StartDateTime, EndDateTime)
+                        Case Else
+                            colWarehouses = Me.LoadInMemoryOLE(StartDateTime, EndDateTime)
+                    End Select
+                Case Else
+                    Select Case Me.DataBindingMethod
+                        Case DataBindingMethods.Standard
+                            colWarehouses = Me.LoadStandardSQL()
+                        Case DataBindingMethods.Customized
+                            colWarehouses = Me.LoadCustomizedSQL()
+                        Case DataBindingMethods.InMemory
+                            colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
+                        Case Else
+                            colWarehouses = Me.LoadInMemorySQL(StartDateTime, EndDateTime)
+                    End Select
+            End Select
+        Finally
+            Me.IsLoadingData = False
+        End Try
 
         Return colWarehouses
     End Function
@@ -595,9 +602,9 @@ Partial Public Class Databinding
     Private Sub MapData(ByRef ObjectToMapDataTo As Object, ByRef DataRowToMapDataFrom As DataRow, ByRef DataColumnsForNames As DataColumnCollection, ByRef ColumnMapObject As ColumnMapping)
         Me.IsMappingData = True
         For Each objdCol As DataColumn In DataColumnsForNames
-            ' The column name is used as the lookup key. When it has no entry in the mapping, the
+            ' The property whose mapping entry names this column. When no entry names it, the
             ' column name itself is taken as the property name.
-            Dim PropertyName As String = Me.GetColumnMap(ColumnMapObject, objdCol.ColumnName)
+            Dim PropertyName As String = If(ColumnMapObject.Mapping.FirstOrDefault(Function(m) m.Value = objdCol.ColumnName).Key, objdCol.ColumnName)
             Try
                 Dim prop As PropertyInfo = ObjectToMapDataTo.GetType().GetProperty(PropertyName)
                 ' Columns with no property of the same name are skipped silently. DBNull values
@@ -611,6 +618,7 @@ Partial Public Class Databinding
                 End If
 
             Catch ex As Exception
+                Me.IsMappingData = False
                 Throw New Exception("There was an error mapping the data: " & objdCol.ColumnName, ex)
             End Try
         Next
@@ -629,7 +637,7 @@ Partial Public Class Databinding
 
 
             For Each objdCol As DataColumn In DataColumnsForNames
-                Dim PropertyName As String = Me.GetColumnMap(ColumnMapObject, objdCol.ColumnName)
+                Dim PropertyName As String = If(ColumnMapObject.Mapping.FirstOrDefault(Function(m) m.Value = objdCol.ColumnName).Key, objdCol.ColumnName)
 
                 Try
                     ' Unlike MapData, every column here must have a matching property. A missing

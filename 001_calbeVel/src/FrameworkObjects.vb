@@ -819,7 +819,7 @@ Public Class FrameworkObjects
         Private l_Description As String = ""
         Private l_SchedStartTime As Date
         Private l_SchedEndTime As Date
-        Private l_ShipmentType As ShipmentTypes = ShipmentType
+        Private l_ShipmentType As ShipmentTypes = FrameworkObjects.ShipmentType
         Private l_BreakoutDockQty As Int64 = ShipmentBreakoutQty
         Private l_EquipmentID As String = ShipmentEquipmentID
         Private l_CarrierID As String = ShipmentCarrierID
