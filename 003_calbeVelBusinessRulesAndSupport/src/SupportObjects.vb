@@ -219,11 +219,11 @@ Public Class SupportObjects
             End Set
         End Property
 
-        Public Property errorEncountered As SystemException
+        Public Property errorEncountered As Exception
             Get
                 Return l_errorEncountered
             End Get
-            Set(ByVal value As SystemException)
+            Set(ByVal value As Exception)
                 l_errorEncountered = value
             End Set
         End Property
@@ -248,11 +248,11 @@ Public Class SupportObjects
             End Set
         End Property
 
-        Public Property errorEncountered As SystemException
+        Public Property errorEncountered As Exception
             Get
                 Return l_errorEncountered
             End Get
-            Set(ByVal value As SystemException)
+            Set(ByVal value As Exception)
                 l_errorEncountered = value
             End Set
         End Property
