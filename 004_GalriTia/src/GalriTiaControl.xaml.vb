@@ -61,7 +61,7 @@ Class MelteDor
     Private Sub MediaElementContent_MediaFailed(ByVal sender As Object, _
             ByVal e As System.Windows.ExceptionRoutedEventArgs) Handles _
             MediaElementContent.MediaFailed
-        MessageBox.Show("Error playing " + MediaElementContent.Source.AbsoluteUri _
+        MessageBox.Show("Error playing " + MediaElementContent.Source.OriginalString _
                     + ": " _
                     & vbCr + vbLf + vbCr + vbLf _
                     & e.ErrorException.Message, _
@@ -133,18 +133,19 @@ Class MelteDor
             MediaElementContent.Play()
         Catch ex As Exception
             MessageBox.Show( _
-            "Error playing " + currentMovie.movieURI.AbsoluteUri _
+            "Error playing " + currentMovie.movieURI.OriginalString _
             + ": " _
             & vbCr + vbLf + vbCr + vbLf _
             & ex.Message, _
             "ZALVEVIK Media Player Error", _
             MessageBoxButton.OK)
-            MediaElementContent_MediaEnded("Media Error", _
-                        New Windows.RoutedEventArgs)
             ComboBoxPlayList.IsEnabled = True
             ButtonPause.IsEnabled = False
             ButtonStop.Content = "Start"
             ButtonStop.IsEnabled = False
+            ' Moves on after the reset, so a next item that starts keeps its own Stop button.
+            MediaElementContent_MediaEnded("Media Error", _
+                        New Windows.RoutedEventArgs)
         End Try
     End Sub
 
