@@ -67,6 +67,76 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub DayView_OfAWarehouse_ShowsOnlyTheDocksThatTakeEveryChosenCargoType()
+        Dim model As New objSELLEREXObjects()
+        Dim warehouse = NewWarehouse(model)
+        Dim dry As New objCargoType(model)
+        Dim frozen As New objCargoType(model)
+        Dim both = NewDock(model, warehouse, 1)
+        both.CargoTypes.AddRange({dry.CargoID, frozen.CargoID})
+        NewDock(model, warehouse, 2).CargoTypes.Add(dry.CargoID)
+        NewDock(model, warehouse, 3).CargoTypes.Add(frozen.CargoID)
+
+        Dim view As New calbeVelDayView
+        view.SetWarehouseDetails(model, model.Warehouses, #3/3/2027#, New List(Of objCargoType) From {dry, frozen})
+        Dim shown = CType(view.Controls.Find("DbiDayView1", True).Single(), dbiDayView).Locations
+        Assert.Equal({both.LoadingDockID.ToString}, shown.Cast(Of dbiLocationItem).Select(Function(l) l.EntryID))
+    End Sub
+
+    <Fact>
+    Public Sub ObjectDetail_SelectsTheRecordsEnumValue_ReportsAChange_AndDisposesTheOldControls()
+        Dim model As New objSELLEREXObjects()
+        Dim table As New DataTable
+        table.Columns.Add("ShipmentType", GetType(Integer))
+        Dim shipment As New objShipment(model)
+        shipment.ShipmentType = ShipmentTypes.Cross_Dock
+        shipment.AttachedDataRow = table.NewRow()
+
+        Dim view As New calbeVelObjectDetail
+        view.DisplayObject(shipment, model)
+        Dim combo = view.Controls.OfType(Of ComboBox).Single()
+        Assert.Equal(ShipmentTypes.Cross_Dock, combo.SelectedItem)
+        Dim changed = 0
+        AddHandler view.ComboBoxChanged, Sub() changed += 1
+        combo.SelectedIndex = 0
+        Assert.Equal(1, changed)
+
+        view.DisplayObject(shipment, model)
+        Assert.True(combo.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub RuleDialog_RefusesWhenClosedByItsBox_AndListsOnlyTheLatestCheck()
+        Dim model As New objSELLEREXObjects()
+        Dim dock = NewDock(model, NewWarehouse(model), 1)
+        NewShipment(model, dock, #3/3/2027 8:00:00 AM#, #3/3/2027 9:00:00 AM#)
+        Dim clash = NewShipment(model, dock, #3/3/2027 8:00:00 AM#, #3/3/2027 9:00:00 AM#)
+        Dim rules As New BusinessRuleObjects(model)
+        Dim dialog As New calbeVel.Dialogs.dlgBusinessRule(rules)
+        Answer(Of calbeVel.Dialogs.dlgBusinessRule)("OK_Button", Sub() dialog.StartProcessSynch(clash, BusinessRuleObjects.RequestAction.Change))
+        Assert.True(dialog.Allow)
+        Answer(Of calbeVel.Dialogs.dlgBusinessRule)(Sub(shown) shown.Close(), Sub() dialog.StartProcessSynch(clash, BusinessRuleObjects.RequestAction.Change))
+        Assert.False(dialog.Allow)
+        Assert.Equal(dialog.BRResponse.Responses.Count, CType(dialog.Controls.Find("dbiListBusinessRules", True).Single(), dbiList).Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SharedMethods_CopyTheListedControlsAndReportAConversionThatFails()
+        Dim model As New objSELLEREXObjects()
+        Dim shipment As New objShipment(model)
+        shipment.Notes = "Fragile"
+        Dim panel As New Panel
+        panel.Controls.Add(New TextBox With {.Tag = "Description", .Text = "Late truck"})
+        panel.Controls.Add(New CheckBox With {.Tag = "Notes"})
+        calbeVel.UserInterface.SharedMethods.UpdateControlsToSELLEREXObject(panel, shipment, model)
+        Assert.Equal("Late truck", shipment.Description)
+        Assert.Equal("Fragile", shipment.Notes)
+
+        panel.Controls.Add(New TextBox With {.Tag = "Priority", .Text = "high"})
+        Assert.ThrowsAny(Of Exception)(Sub() calbeVel.UserInterface.SharedMethods.UpdateControlsToSELLEREXObject(panel, shipment, model))
+    End Sub
+
+    <Fact>
     Public Sub PrintSettingsPanels_CarryEachControlsSettingsOver()
         Dim printer As New PrinterSettings
         Dim schedule As New dbiSchedule With {.PrintTitle = "Docks", .PrintSubTitle = "North", .PrintFont = New Font("Arial", 9), .PrintReportType = Dbi.WinControl.enumPrintReportType.TimeSpan, .PrintTitleAlign = ContentAlignment.TopCenter}

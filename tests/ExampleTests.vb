@@ -82,6 +82,26 @@ Public Class ExampleTests
     End Sub
 
     <Fact>
+    Public Sub Schedule_WithoutARulesObject_AddsAndRemovesShipmentsAtOnce()
+        Using window As New Form With {.Width = 1000, .Height = 600}
+            Dim bare As New calbeVelSchedule With {.Dock = DockStyle.Fill}
+            window.Controls.Add(bare)
+            window.Show()
+            bare.SetMainObjects(form.Model, Nothing, Monday, Monday.AddDays(2))
+            Dim bars = Inner(Of dbiSchedule)(bare, "dbiScheduleMain")
+            Dim added = 0
+            AddHandler bare.clShipmentAfterAdd, Sub() added += 1
+            bars.Items(0).Expand()
+            Drag(bars, At(bars, 3, Monday.AddHours(10)), At(bars, 3, Monday.AddHours(12)))
+            Pump(300)
+            Assert.Equal(1, added)
+            Drag(bars, At(bars, 3, Monday.AddHours(14.5)), At(bars, 3, Monday.AddHours(14.5)))
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bars, {New KeyEventArgs(Keys.Delete)})
+            PumpUntil(Function() Saved("Solvents pickup") Is Nothing, "the removal was not saved")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Schedule_ShowsTipsAndTheObjectMenuFiltersByCargoAndScrollsToAShipment()
         Dim bars = Inner(Of dbiSchedule)(form.Schedule, "dbiScheduleMain")
         bars.Items(0).Expand()
@@ -171,12 +191,25 @@ Public Class ExampleTests
         PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Single().OrderDetails.Count = 0, "the order line was not deleted")
         Choose(flour, "Shipment: Flour delivery", "Add Order Header")
         PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Count = 2, "the order header was not added")
+        ' With the rules off for removals, the order is taken off its shipment at once.
+        form.Schedule.dbiSchedContextMenu.BusinessRulesOnRemove = False
+        Dim added = flour.OrderHeaders(1)
+        Choose(added, "Order Header: " & added.OrderEntryID, "Delete Order Header")
+        PumpUntil(Function() Saved("Flour delivery").OrderHeaders.Count = 1, "the order header was not deleted")
+        Assert.Equal(1, flour.OrderHeaders.Count)
+        form.Schedule.dbiSchedContextMenu.BusinessRulesOnRemove = True
 
         Dim dock2 = model.Warehouses(0).LoadingDocks(1)
         Choose(dock2, "LoadingDock: North Dock 2", "Accepted Cargo Types", "Frozen")
         PumpUntil(Function() server.LoadedModel().GetLoadingDockFromGUID(dock2.LoadingDockID).CargoTypes.Count = 2, "the cargo type was not added")
 
         Dim closure = model.LoadingDockExceptions.Single()
+        ' Opened twice, the menu still reports each dock once, on its own side.
+        Dim affected As List(Of objLoadingDock) = Nothing
+        AddHandler form.Schedule.dbiSchedContextMenu.cmLoadingDockExceptionAllAffectedClicked, Sub(sender, e) affected = e.argsAffectedDocks
+        form.Schedule.dbiSchedContextMenu.BuildMenu(closure)
+        Choose(closure, "Loading Dock Exception: Door repair", "Remove Affected Loading Dock")
+        Assert.Equal({dock2}, affected)
         Choose(closure, "Loading Dock Exception: Door repair", "Add UnAffected Loading Dock", "North", "North Dock 1")
         Choose(closure, "Loading Dock Exception: Door repair", "Remove Affected Loading Dock", "North", "North Dock 2")
         PumpUntil(Function() server.LoadedModel().LoadingDockExceptions.Single().LoadingDocks.SequenceEqual({model.Warehouses(0).LoadingDocks(0).LoadingDockID}), "the closure's docks were not saved")

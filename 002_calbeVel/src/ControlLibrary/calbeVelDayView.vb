@@ -343,12 +343,11 @@ Partial Public Class calbeVelDayView
                 For Each objLd As objLoadingDock In objWh.LoadingDocks
                     Dim boolAdd As Boolean = True
 
-                    ' With no cargo types given, every dock of every warehouse is shown.
+                    ' With no cargo types given, every dock of every warehouse is shown; else only a
+                    ' dock that takes every given cargo type.
                     If l_ColCargoTypes.Count > 0 Then
                         For Each objCargo As objCargoType In l_ColCargoTypes
-                            If objLd.CargoTypes.Contains(objCargo.CargoID) = True Then
-                                boolAdd = True
-                            Else
+                            If objLd.CargoTypes.Contains(objCargo.CargoID) = False Then
                                 boolAdd = False
                             End If
 
@@ -817,8 +816,10 @@ Partial Public Class calbeVelDayView
                     Dim imgTheIcon As Image = Image.FromStream(New System.IO.MemoryStream(byctIcon))
 
                     g.DrawImage(imgTheIcon, intWidth, 0)
+                    imgTheIcon.Dispose()
                     intWidth += 18
                 Next
+                g.Dispose()
 
                 Return l_Bitmap
             Else
@@ -849,9 +850,10 @@ Partial Public Class calbeVelDayView
             If keysCurKeys = (Keys.Control) Then
                 'select multiple dates
                 DbiDate1.Date = e.End
-                ' Ctrl-click toggles the clicked date in or out of the displayed dates.
+                ' Ctrl-click toggles the clicked date in or out of the displayed dates. The last
+                ' date shown stays, since the reload shows at least one.
                 If l_LoadingDockDisplayDates.Contains(e.Start) Then
-                    l_LoadingDockDisplayDates.Remove(e.Start)
+                    If l_LoadingDockDisplayDates.Count > 1 Then l_LoadingDockDisplayDates.Remove(e.Start)
                 Else
                     l_LoadingDockDisplayDates.Add(e.Start)
                 End If
@@ -1066,6 +1068,7 @@ Partial Public Class calbeVelDayView
         If dlgPrint.DialogResult = Windows.Forms.DialogResult.OK Then
             DbiDayView1.PrintPreview(Settings)
         End If
+        dlgPrint.Dispose()
     End Sub
 
 
@@ -1076,6 +1079,7 @@ Partial Public Class calbeVelDayView
         If dlgPrint.DialogResult = Windows.Forms.DialogResult.OK Then
             DbiDayView1.Print(Settings)
         End If
+        dlgPrint.Dispose()
     End Sub
 
     ''' <summary>

@@ -12,6 +12,7 @@ Public Class calbeVelObjectDetail
     Public Event NumericValueChanged(ByRef sender As Object, ByRef e As System.EventArgs)
     Public Event DateTimeChanged(ByRef sender As Object, ByRef e As System.EventArgs)
     Public Event MaskFloatChanged(ByRef sender As Object, ByRef e As System.EventArgs)
+    Public Event ComboBoxChanged(ByRef sender As Object, ByRef e As System.EventArgs)
     Public Event DaysOfWeekValidating(sender As Object, e As System.ComponentModel.CancelEventArgs, DaysOfWeek() As Byte)
 
     ''' <summary>
@@ -80,8 +81,13 @@ Public Class calbeVelObjectDetail
     '**************************************************
     Public Sub DisplayObject(ByRef ObjectToDisplay As Object, ByRef ParentSELLEREXObject As FrameworkObjects.objSELLEREXObjects)
         ' Clearing first matters because LayoutControls walks every child in Me.Controls. Leftover
-        ' controls from the previous record would be aligned and counted into LastBottom.
+        ' controls from the previous record would be aligned and counted into LastBottom. The
+        ' removed controls are disposed, so their handles do not pile up record after record.
+        Dim OldControls() As Control = Me.Controls.Cast(Of Control).ToArray()
         Me.Controls.Clear()
+        For Each OldControl As Control In OldControls
+            OldControl.Dispose()
+        Next
         Me.Refresh()
 
         calbeVelObjectToDisplay = ObjectToDisplay
@@ -425,12 +431,19 @@ Public Class calbeVelObjectDetail
         'Add some column wise data to the DisplayControl
         DisplayControlToUse.ControlValue = controlValue
 
-        'This assumes we're looking for an enumeration listing
+        'This assumes we're looking for an enumeration listing. With its own binding context the
+        ' combo is filled at once, so the record's value can be selected.
+        newcombo.BindingContext = New BindingContext
         newcombo.DataSource = [Enum].GetValues(curPropInfo.PropertyType)
+        newcombo.SelectedItem = controlValue
 
         newcombo.Width = 250
         newcombo.Tag = DisplayControlToUse
         DisplayControlToUse.ControlType = newcombo
+
+        ' The handler is attached after the selection is set, so filling the combo raises no
+        ' ComboBoxChanged.
+        AddHandler newcombo.SelectedIndexChanged, AddressOf l_ComboBoxChanged
 
     End Sub
 
@@ -702,6 +715,14 @@ Public Class calbeVelObjectDetail
     '**************************************************
     Sub l_MaskFloatChange(ByVal sender As Object, ByVal e As System.EventArgs)
         RaiseEvent MaskFloatChanged(sender, e)
+    End Sub
+    '**************************************************
+    'Arguments: same as event
+    'Returns: same as event
+    'Description: Raises alert
+    '**************************************************
+    Sub l_ComboBoxChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseEvent ComboBoxChanged(sender, e)
     End Sub
     '**************************************************
     'Arguments: same as event

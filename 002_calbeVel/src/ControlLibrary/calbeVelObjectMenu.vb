@@ -1047,8 +1047,12 @@ Namespace ControlLibrary
             Dim sCheck As String
 
             ' Cleared first because every builder appends to Items; without this, sections from
-            ' earlier right-clicks would pile up.
+            ' earlier right-clicks would pile up. The old items are disposed with their controls.
+            Dim OldItems() As ToolStripItem = Me.Items.Cast(Of ToolStripItem).ToArray()
             Me.Items.Clear()
+            For Each OldItem As ToolStripItem In OldItems
+                OldItem.Dispose()
+            Next
 
             '----------------------------------------------------------
             'INSTRUCTION: Check SELLEREX Objects
@@ -1329,6 +1333,9 @@ Namespace ControlLibrary
             menuAddLoadingDock = CType(menuItem1.DropDownItems.Add("Add UnAffected Loading Dock", Nothing, LoadingDockExceptionAllUnAffectedEventHandler), ToolStripMenuItem)
             menuAddLoadingDock.Tag = ContextTag
 
+            ' The split is gathered anew for this menu, so no dock of an earlier one is reported.
+            l_AffectedLoadingDocks = New List(Of objLoadingDock)
+            l_UnAffectedLoadingDocks = New List(Of objLoadingDock)
             For Each currentWarehouse As objWarehouse In SELLEREXObjects.Warehouses
 
                 Dim tempMenu1 As New ToolStripMenuItem
@@ -1411,6 +1418,9 @@ Namespace ControlLibrary
             menuAddLoadingDock = CType(menuItem1.DropDownItems.Add("Add UnAffected Loading Dock", Nothing, RecurrenceLoadingDockExceptionAllUnAffectedEventHandler), ToolStripMenuItem)
             menuAddLoadingDock.Tag = ContextTag
 
+            ' The split is gathered anew for this menu, so no dock of an earlier one is reported.
+            l_AffectedLoadingDocks = New List(Of objLoadingDock)
+            l_UnAffectedLoadingDocks = New List(Of objLoadingDock)
             For Each currentWarehouse As objWarehouse In SELLEREXObjects.Warehouses
 
                 Dim tempMenu1 As New ToolStripMenuItem
@@ -1828,7 +1838,8 @@ Namespace ControlLibrary
                     g_EventArgMethod = Dialogs.EventMethods.ObjectMenu_OrderHeaderDelete
                     timerEventSynch.Enabled = True
                 Else
-                    argsEvent.argsOrderHeaderToDelete.Remove()
+                    ' Remove is given the owning shipment, found through the order's ShipmentID.
+                    argsEvent.argsOrderHeaderToDelete.Remove(argsEvent.argsSELLEREXObject.GetShipmentFromGUID(argsEvent.argsOrderHeaderToDelete.ShipmentID))
                     l_UpdateDataTimer.Enabled = True
                 End If
             End If
@@ -1877,6 +1888,8 @@ Namespace ControlLibrary
                     g_EventArg = argsEvent
                     g_EventArgMethod = Dialogs.EventMethods.ObjectMenu_OrderDetailCargoTypeChange
                     timerEventSynch.Enabled = True
+                Else
+                    l_UpdateDataTimer.Enabled = True
                 End If
             Else
                 argsEvent.argsOrderDetail.CargoTypeID = argsEvent.argsOldCargoType.CargoID

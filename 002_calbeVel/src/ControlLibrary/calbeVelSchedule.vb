@@ -338,6 +338,7 @@ Partial Public Class calbeVelSchedule
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Me.MainSELLEREXObjects.SELLEREXDatabinding.AutoUpdateData = True
         Me.dbiScheduleMain.Items.Clear()
+        Me.imagelistLoadingDockCarg.Images.Clear()
         For Each curWarehouse As objWarehouse In Me.MainSELLEREXObjects.Warehouses
             Dim tmpSchedItemWarehouse As New Schedule.dbiScheduleItem
             tmpSchedItemWarehouse.Text = curWarehouse.Description
@@ -350,8 +351,8 @@ Partial Public Class calbeVelSchedule
                 Dim tmpSchedItemLoadingDock As New Schedule.dbiScheduleItem
                 tmpSchedItemLoadingDock.Text = curLoadingDock.Description
                 tmpSchedItemLoadingDock.Tag = curLoadingDock
-                ' This adds a new image to the image list on every call, so each reload adds one
-                ' image per dock.
+                ' This adds a new image to the image list, which each reload clears first, so
+                ' the list holds one image per dock.
                 tmpSchedItemLoadingDock.ImageIndex = Me.MakeImageForLoadingDock(tmpSchedItemLoadingDock)
                 tmpSchedItemLoadingDock.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
                 tmpSchedItemWarehouse.Items.Add(tmpSchedItemLoadingDock)
@@ -411,6 +412,12 @@ Partial Public Class calbeVelSchedule
         Me.dbiScheduleMain.SchedScrollValue = curXScroll
 
         Me.dbiScheduleMain.TitleText = "Warehouse/Loading Dock Display All"
+        ' The docks were drawn anew in their own colours, so a cargo filter's title goes too.
+        If g_IsFiltered Then
+            g_IsFiltered = False
+            Me.dbiScheduleMain.TitleImage = Nothing
+            Me.dbiScheduleMain.TitleBackColor = Color.White
+        End If
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
     End Sub
@@ -567,6 +574,7 @@ Partial Public Class calbeVelSchedule
                 Me.dbiScheduleMain.Schedules(0).RulerDivisions = 1
         End Select
         Me.l_ScheduleView = ScheduleView
+        If KeepCurrentPosition Then Me.dbiScheduleMain.VertScrollValue = currentVertPos
 
     End Sub
     Private Function CalcTimeDistance(ByVal ViewType As calbeVelSchedule.ScheduleViews, _
@@ -888,8 +896,10 @@ Partial Public Class calbeVelSchedule
                     Dim tmpImageBuffer() As Byte = CType(curCargo.Icon, Byte())
                     Dim tmpImage As Image = Image.FromStream(New System.IO.MemoryStream(tmpImageBuffer))
                     g.DrawImage(tmpImage, imgLoc, 0)
+                    tmpImage.Dispose()
                     imgLoc += 18
                 Next
+                g.Dispose()
                 Return bm
             Else
                 Return New Bitmap(16, 16)
@@ -1043,8 +1053,8 @@ Partial Public Class calbeVelSchedule
             ' With rules on, the rules dialog does not run inside the schedule's own event. The
             ' args are stored and the timer starts it on its next tick, with the designer's
             ' default interval. Only one pending event is held, so a second one before the tick
-            ' replaces the first.
-            If Me.BusinessRulesOnShipmentAdd = True Then
+            ' replaces the first. Without a rules object there is no dialog, so the rules are off.
+            If Me.BusinessRulesOnShipmentAdd = True AndAlso Me.g_BusinessRulesDialog IsNot Nothing Then
                 Me.g_EventArg = calbeVelScheduleArgs
                 Me.g_EventArgMethod = calbeVel.Dialogs.EventMethods.dbiSchedule_AfterTimeBarInserted
                 Me.timerEventSynch.Enabled = True
@@ -1085,7 +1095,7 @@ Partial Public Class calbeVelSchedule
         End With
         RaiseEvent clShipmentBeforeChange(Me, calbeVelObjectArgs)
         If calbeVelObjectArgs.Allow Then
-            If Me.BusinessRulesOnShipmentChange = True Then
+            If Me.BusinessRulesOnShipmentChange = True AndAlso Me.g_BusinessRulesDialog IsNot Nothing Then
                 Me.g_EventArg = calbeVelObjectArgs
                 Me.g_EventArgMethod = calbeVel.Dialogs.EventMethods.dbiSchedule_BeforeTimeBarMove
                 Me.timerEventSynch.Enabled = True
@@ -1121,7 +1131,7 @@ Partial Public Class calbeVelSchedule
         End With
         RaiseEvent clShipmentBeforeChange(Me, calbeVelObjectArgs)
         If calbeVelObjectArgs.Allow Then
-            If Me.BusinessRulesOnShipmentChange = True Then
+            If Me.BusinessRulesOnShipmentChange = True AndAlso Me.g_BusinessRulesDialog IsNot Nothing Then
                 Me.g_EventArg = calbeVelObjectArgs
                 Me.g_EventArgMethod = calbeVel.Dialogs.EventMethods.dbiSchedule_BeforeTimeBarSize
                 Me.timerEventSynch.Enabled = True
@@ -1142,12 +1152,17 @@ Partial Public Class calbeVelSchedule
         calbeVelScheduleArgs.argLoadingDock = e.ScheduleItem.Tag
         calbeVelScheduleArgs.argWarehouse = Me.MainSELLEREXObjects.GetWarehouseFromGUID(e.ScheduleItem.Tag.WarehouseID)
         RaiseEvent clShipmentBeforeRemove(Me, calbeVelScheduleArgs)
-        ' An allowed removal is always passed to the rules dialog on the next timer tick; the bar
-        ' itself is not removed here.
+        ' With rules on, an allowed removal is passed to the rules dialog on the next timer tick;
+        ' with them off, the shipment is removed here. The bar itself is not removed here.
         If calbeVelScheduleArgs.Allow Then
-            Me.g_EventArg = calbeVelScheduleArgs
-            Me.g_EventArgMethod = calbeVel.Dialogs.EventMethods.dbiSchedule_BeforeTimeBarRemove
-            Me.timerEventSynch.Enabled = True
+            If Me.BusinessRulesOnShipmentRemove = True AndAlso Me.g_BusinessRulesDialog IsNot Nothing Then
+                Me.g_EventArg = calbeVelScheduleArgs
+                Me.g_EventArgMethod = calbeVel.Dialogs.EventMethods.dbiSchedule_BeforeTimeBarRemove
+                Me.timerEventSynch.Enabled = True
+            Else
+                calbeVelScheduleArgs.argShipment.Remove(calbeVelScheduleArgs.argLoadingDock)
+                RaiseEvent clShipmentAfterRemove(Me, calbeVelScheduleArgs)
+            End If
         Else
             e.AllowRemoval = False
         End If
@@ -1337,7 +1352,7 @@ Partial Public Class calbeVelSchedule
     Private Sub timerEventSynch_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerEventSynch.Tick
         ' The timer is switched off first so each stored event is processed exactly once.
         ' g_BusinessRulesDialog exists only after SetMainBusinessRules has been given a rules
-        ' object.
+        ' object; without it the handlers never start the timer.
         Me.timerEventSynch.Enabled = False
         ' The control passes itself in, so the dialog can raise the after-events through the
         ' public evnt methods below.

@@ -475,8 +475,8 @@ Public Class calbeVelStyleControls
     ''' </summary>
     Private Sub dbiListItemsXML(ByVal toImport As Boolean, ByRef MyList As Dbi.WinControl.List.dbiList)
         If toImport Then
-            ' The Catch shows no message. A missing or malformed list section keeps the properties
-            ' set before the failure, and the rest stay unchanged.
+            ' The Catch shows the same message as the schedule sections. A missing or malformed
+            ' list section keeps the properties set before the failure, and the rest stay unchanged.
             Try
                 Dim xmlNode As Xml.XmlNode = XMLToImport.SelectSingleNode("ListStyles/List")
                 MyList.BodyForeColor = Drawing.Color.FromArgb(xmlNode.SelectSingleNode("BodyColor").InnerText)
@@ -495,6 +495,7 @@ Public Class calbeVelStyleControls
                 MyList.InactiveForeColor = Drawing.Color.FromArgb(xmlNode.SelectSingleNode("InactiveForeColor").InnerText)
 
             Catch ex As Exception
+                MessageBox.Show("Please verify that the XML supplied was created in the correct format.", "Invalid XML Format")
             End Try
         End If
     End Sub
@@ -520,6 +521,7 @@ Public Class calbeVelStyleControls
                 MyList.HeaderStyle = xmlNode.SelectSingleNode("Style").InnerText
 
             Catch ex As Exception
+                MessageBox.Show("Please verify that the XML supplied was created in the correct format.", "Invalid XML Format")
             End Try
         End If
     End Sub
@@ -540,6 +542,7 @@ Public Class calbeVelStyleControls
                 MyList.TitleBorder = xmlNode.SelectSingleNode("BorderType").InnerText
 
             Catch ex As Exception
+                MessageBox.Show("Please verify that the XML supplied was created in the correct format.", "Invalid XML Format")
             End Try
         End If
     End Sub
@@ -563,6 +566,7 @@ Public Class calbeVelStyleControls
                 MyList.VertGridColor = Drawing.Color.FromArgb(xmlNode.SelectSingleNode("VertLineColor").InnerText)
 
             Catch ex As Exception
+                MessageBox.Show("Please verify that the XML supplied was created in the correct format.", "Invalid XML Format")
             End Try
         End If
     End Sub
@@ -580,6 +584,7 @@ Public Class calbeVelStyleControls
                 MyList.PreSelectBorder = xmlNode.SelectSingleNode("SelectedBorderType").InnerText
 
             Catch ex As Exception
+                MessageBox.Show("Please verify that the XML supplied was created in the correct format.", "Invalid XML Format")
             End Try
         End If
     End Sub

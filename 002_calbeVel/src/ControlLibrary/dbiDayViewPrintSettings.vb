@@ -29,10 +29,10 @@ Public Class dbiDayViewPrintSettings
         ComboBoxPageTitleAlign.SelectedItem = CType(curDayView.PrintTitleAlign, System.Drawing.ContentAlignment)
         ComboBoxReportType.DataSource = [Enum].GetValues(GetType(WinControl.enumPrintReportType))
         ComboBoxReportType.SelectedItem = curDayView.PrintReportType
-        NumericUpDownMarginBottom.Value = curPrinterSettings.DefaultPageSettings.Margins.Bottom
-        NumericUpDownMarginLeft.Value = curPrinterSettings.DefaultPageSettings.Margins.Left
-        NumericUpDownMarginRight.Value = curPrinterSettings.DefaultPageSettings.Margins.Right
-        NumericUpDownMarginTop.Value = curPrinterSettings.DefaultPageSettings.Margins.Top
+        NumericUpDownMarginBottom.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Bottom, NumericUpDownMarginBottom.Maximum)
+        NumericUpDownMarginLeft.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Left, NumericUpDownMarginLeft.Maximum)
+        NumericUpDownMarginRight.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Right, NumericUpDownMarginRight.Maximum)
+        NumericUpDownMarginTop.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Top, NumericUpDownMarginTop.Maximum)
         Me.Refresh()
     End Sub
 

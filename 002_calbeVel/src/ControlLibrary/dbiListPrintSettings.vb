@@ -73,10 +73,10 @@ Public Class dbiListPrintSettings
 
         ' The margin boxes run from 0 to 200 in the printer's hundredths of an inch, so 200 is 2
         ' inches. A stored margin outside that range makes this assignment throw.
-        NumericUpDownMarginBottom.Value = curPrinterSettings.DefaultPageSettings.Margins.Bottom
-        NumericUpDownMarginLeft.Value = curPrinterSettings.DefaultPageSettings.Margins.Left
-        NumericUpDownMarginRight.Value = curPrinterSettings.DefaultPageSettings.Margins.Right
-        NumericUpDownMarginTop.Value = curPrinterSettings.DefaultPageSettings.Margins.Top
+        NumericUpDownMarginBottom.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Bottom, NumericUpDownMarginBottom.Maximum)
+        NumericUpDownMarginLeft.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Left, NumericUpDownMarginLeft.Maximum)
+        NumericUpDownMarginRight.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Right, NumericUpDownMarginRight.Maximum)
+        NumericUpDownMarginTop.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Top, NumericUpDownMarginTop.Maximum)
 
         Me.Refresh()
     End Sub

@@ -53,11 +53,11 @@ Public Class dbiSchedulePrintSettings
         Me.ComboBoxReportType.SelectedItem = curSchedule.PrintReportType
 
         ' Margins are in hundredths of an inch, so 100 is one inch. The boxes allow 0 to 200, and
-        ' a value outside that range throws here.
-        Me.NumericUpDownMarginBottom.Value = curPrinterSettings.DefaultPageSettings.Margins.Bottom
-        Me.NumericUpDownMarginLeft.Value = curPrinterSettings.DefaultPageSettings.Margins.Left
-        Me.NumericUpDownMarginRight.Value = curPrinterSettings.DefaultPageSettings.Margins.Right
-        Me.NumericUpDownMarginTop.Value = curPrinterSettings.DefaultPageSettings.Margins.Top
+        ' a wider margin is shown as 200.
+        Me.NumericUpDownMarginBottom.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Bottom, Me.NumericUpDownMarginBottom.Maximum)
+        Me.NumericUpDownMarginLeft.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Left, Me.NumericUpDownMarginLeft.Maximum)
+        Me.NumericUpDownMarginRight.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Right, Me.NumericUpDownMarginRight.Maximum)
+        Me.NumericUpDownMarginTop.Value = Math.Min(curPrinterSettings.DefaultPageSettings.Margins.Top, Me.NumericUpDownMarginTop.Maximum)
 
         ' Each button's BackColor is where the chosen color is kept, and Apply reads it back from
         ' there.

@@ -156,7 +156,8 @@ Public Class dlgBusinessRule
     Public Sub StartProcessSynch(ByVal SELLEREXObjectToProcess As Object, ByVal RequestAction As BusinessRuleObjects.RequestAction, Optional ByVal businessruleParameters As BusinessRuleObjects.BusinessRuleRequestParameters = Nothing)
 
         ' No change has been made yet on this path, so nothing is undone here. The caller reads
-        ' Allow and BRResponse after this returns.
+        ' Allow and BRResponse after this returns. Rows of an earlier check are cleared first.
+        Me.dbiListBusinessRules.Items.Clear()
         Me.ProcessRule(SELLEREXObjectToProcess, RequestAction, Me.l_BusinessRulesToApply, "Business Rule Violation(s)... " & vbNewLine & _
                                 "Do you want to override and allow the change?", Me.ParentForm, businessruleParameters)
 
@@ -186,8 +187,7 @@ Public Class dlgBusinessRule
             Dim oDbiList As Dbi.WinControl.dbiNodeItem
 
             ' Responses are read as plain strings, one read-only list row per response. The list
-            ' is cleared only in StartProcess, so rows added through StartProcessSynch stay until
-            ' the next StartProcess call.
+            ' is cleared at the start of StartProcess and of StartProcessSynch.
             For Each BusinessRuleResponseText In Me.BRResponse.Responses
                 oDbiList = New Dbi.WinControl.dbiNodeItem
                 With oDbiList
@@ -196,7 +196,9 @@ Public Class dlgBusinessRule
                 End With
                 Me.dbiListBusinessRules.Items.Add(oDbiList)
             Next
-            'if there are (error) messages in the business rules display the Violation
+            'if there are (error) messages in the business rules display the Violation. Closed
+            ' by its close box, the dialog refuses, whatever an earlier run allowed.
+            Me.Allow = False
             Me.ShowDialog(ParentForm)
         Else
             ' allow change without displaying the warning dialog
@@ -277,8 +279,8 @@ Public Class dlgBusinessRule
             End If
 
             ' Both the shipment's scheduled times and the bar's own Start and End are restored,
-            ' because the bar already shows the resized times.
-            If Not Me.Allow Then
+            ' because the bar already shows the resized times. The event's own Allow decides.
+            If Not oShipmentArgsMove.Allow Then
                 oShipmentArgsMove.argShipment.SchedStartTime = oShipmentArgsMove.argOrigStart
                 oShipmentArgsMove.argShipment.SchedEndTime = oShipmentArgsMove.argOrigEnd
                 oShipmentArgsMove.argDbiTimebar.Start = oShipmentArgsMove.argOrigStart
@@ -310,7 +312,7 @@ Public Class dlgBusinessRule
                 oShipmentArgsMove.Allow = Me.Allow
             End If
 
-            If Not Me.Allow Then
+            If Not oShipmentArgsMove.Allow Then
                 oShipmentArgsMove.argShipment.SchedStartTime = oShipmentArgsMove.argOrigStart
                 oShipmentArgsMove.argShipment.SchedEndTime = oShipmentArgsMove.argOrigEnd
                 oShipmentArgsMove.argDbiTimebar.Start = oShipmentArgsMove.argOrigStart

@@ -61,7 +61,7 @@ Public Class dlgSELLEREXObjectDetail
                                 m_PropInfo.SetValue(Me.ObjectToDisplay, l_objValue, Nothing)
                             End If
                         Catch ex As System.Exception
-
+                            Throw New Exception("Error Updating Form Data: " & l_objC.Tag.LabelString, ex)
                         End Try
                     End If
                 End If
@@ -152,14 +152,14 @@ Public Class dlgSELLEREXObjectDetail
         Next
     End Sub
     ''' <summary>
-    ''' Every cached property is written back, not just edited ones. A property without a setter
-    ''' throws here, and the click handler rethrows it as "Error Updating Form Data".
+    ''' Every cached property with a setter is written back, not just edited ones. A property
+    ''' without a setter was not edited either, so it is left alone.
     ''' </summary>
     Private Sub ResetProperties()
         For Each l_objkeyValue As Generic.KeyValuePair(Of String, Object) In l_HashTable
             Dim m_PropInfo As System.Reflection.PropertyInfo = Me.ObjectToDisplay.GetType().GetProperty(l_objkeyValue.Key)
 
-            m_PropInfo.SetValue(Me.ObjectToDisplay, l_objkeyValue.Value, Nothing)
+            If m_PropInfo.CanWrite Then m_PropInfo.SetValue(Me.ObjectToDisplay, l_objkeyValue.Value, Nothing)
         Next
 
     End Sub
@@ -177,7 +177,7 @@ Public Class dlgSELLEREXObjectDetail
                         Try
                             Me.ObjectToDisplay.AttachedDataRow.Item(l_objDC) = l_objValue
                         Catch ex As System.Exception
-
+                            Throw New Exception("Error Saving Form Data: " & l_objDC.ColumnName, ex)
                         End Try
 
                     End If

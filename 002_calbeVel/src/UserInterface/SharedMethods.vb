@@ -12,8 +12,8 @@ Namespace UserInterface
                                                     ByRef SELLEREXObjectToUpdate As Object, _
                                                     ByRef ParentSELLEREXObject As objSELLEREXObjects)
 
-            ' An exception from any control ends the whole pass in the outer catch, so controls
-            ' after it keep the record's previous values.
+            ' An exception from any control ends the whole pass and is passed on to the caller, so
+            ' controls after it keep the record's previous values.
             Try
                 ' Only direct children are read; controls inside nested panels or group boxes are
                 ' not visited.
@@ -29,7 +29,10 @@ Namespace UserInterface
                                     ' Tags that map to a name the record has no property for are
                                     ' skipped.
                                     If Not prop Is Nothing Then
-                                        prop.SetValue(SELLEREXObjectToUpdate, GetValue(ctrl, prop), Nothing)
+                                        ' An unlisted kind of control gives Nothing and leaves the
+                                        ' property as it was.
+                                        Dim value As Object = GetValue(ctrl, prop)
+                                        If value IsNot Nothing Then prop.SetValue(SELLEREXObjectToUpdate, value, Nothing)
                                     End If
                                 Catch ex As Exception
                                     Throw New Exception("There was an error mapping the data: " + ctrl.Tag, ex)
@@ -41,7 +44,7 @@ Namespace UserInterface
                     Next
                 End If
             Catch ex As Exception
-                'just dont assign value
+                Throw
             End Try
         End Sub
 
@@ -73,7 +76,7 @@ Namespace UserInterface
         Private Shared Function GetValue(ByRef CtrlToEvaluate As Object, ByVal PropToEval As Reflection.PropertyInfo) As Object
             Dim t As New Object
             ' Exact type match as well; any other control, including one derived from TextBox,
-            ' gives Nothing, which throws in the conversion below.
+            ' gives Nothing before any conversion.
             Select Case CtrlToEvaluate.GetType.ToString
                 Case GetType(TextBox).ToString
                     t = CtrlToEvaluate.Text
@@ -84,7 +87,7 @@ Namespace UserInterface
                 Case GetType(calbeVel.ControlLibrary.zalvevikDateTime).ToString
                     t = CtrlToEvaluate.DateTimeValue
                 Case Else
-                    t = Nothing
+                    Return Nothing
             End Select
 
             '----format to right type
