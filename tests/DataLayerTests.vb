@@ -102,6 +102,15 @@ Public Class DataLayerTests
 
     <Fact>
     Public Sub LoadAllData_ReportsAFailedOrderQuery_AndChangesAreSavedAfterIt()
+        ' An order line query that fails, and a column that cannot fill its property, are
+        ' reported too.
+        Dim lines = server.LoadedModel()
+        lines.SELLEREXDatabinding.cmapOrderDetails.Mapping.Add("LineNumber", "NoSuchColumn")
+        Assert.ThrowsAny(Of Exception)(Sub() lines.LoadAllData())
+        Dim mismatched = server.NewModel()
+        mismatched.SELLEREXDatabinding.cmapShipments.Mapping.Add("Priority", "Description")
+        Assert.ThrowsAny(Of Exception)(Sub() mismatched.LoadAllData())
+
         Dim mapped = server.NewModel()
         mapped.SELLEREXDatabinding.cmapOrderHeaders.Mapping.Add("ShipmentID", "NoSuchColumn")
         Assert.ThrowsAny(Of Exception)(Sub() mapped.LoadAllData())

@@ -115,6 +115,9 @@ Public Class ExampleTests
         menu.Items.OfType(Of ToolStripItem).Single(Function(i) i.Text.StartsWith("Filter by: Cold chain truck")).PerformClick()
         menu.Close()
         Assert.StartsWith("Cargo Filter", bars.TitleText)
+        ' A refresh draws the docks anew, one image each in the list.
+        form.Schedule.DataRefresh()
+        Assert.Equal(5, bars.ImageList.Images.Count)
 
         Dim pallets = Saved("Pallet return")
         form.Schedule.ScrollToShipment(pallets.ShipmentID)
