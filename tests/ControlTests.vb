@@ -85,9 +85,11 @@ Public Class ControlTests
 
     <Fact>
     Public Sub ObjectDetail_SelectsTheRecordsEnumValue_ReportsAChange_AndDisposesTheOldControls()
+        ' The type is kept in a column named otherwise, through the column map.
         Dim model As New objSELLEREXObjects()
+        model.SELLEREXDatabinding.cmapShipments.Mapping.Add("ShipmentType", "Kind")
         Dim table As New DataTable
-        table.Columns.Add("ShipmentType", GetType(Integer))
+        table.Columns.Add("Kind", GetType(Integer))
         Dim shipment As New objShipment(model)
         shipment.ShipmentType = ShipmentTypes.Cross_Dock
         shipment.AttachedDataRow = table.NewRow()

@@ -599,12 +599,19 @@ Partial Public Class Databinding
 
         Return ColumnMapName
     End Function
+    ''' <summary>
+    ''' The property whose mapping entry names the column. A column that no entry names maps to
+    ''' the property of the same name.
+    ''' </summary>
+    Public Function GetPropertyMap(ByVal ColumnMap As ColumnMapping, ByVal ColumnName As String) As String
+        Return If(ColumnMap.Mapping.FirstOrDefault(Function(m) m.Value = ColumnName).Key, ColumnName)
+    End Function
     Private Sub MapData(ByRef ObjectToMapDataTo As Object, ByRef DataRowToMapDataFrom As DataRow, ByRef DataColumnsForNames As DataColumnCollection, ByRef ColumnMapObject As ColumnMapping)
         Me.IsMappingData = True
         For Each objdCol As DataColumn In DataColumnsForNames
             ' The property whose mapping entry names this column. When no entry names it, the
             ' column name itself is taken as the property name.
-            Dim PropertyName As String = If(ColumnMapObject.Mapping.FirstOrDefault(Function(m) m.Value = objdCol.ColumnName).Key, objdCol.ColumnName)
+            Dim PropertyName As String = Me.GetPropertyMap(ColumnMapObject, objdCol.ColumnName)
             Try
                 Dim prop As PropertyInfo = ObjectToMapDataTo.GetType().GetProperty(PropertyName)
                 ' Columns with no property of the same name are skipped silently. DBNull values
@@ -637,7 +644,7 @@ Partial Public Class Databinding
 
 
             For Each objdCol As DataColumn In DataColumnsForNames
-                Dim PropertyName As String = If(ColumnMapObject.Mapping.FirstOrDefault(Function(m) m.Value = objdCol.ColumnName).Key, objdCol.ColumnName)
+                Dim PropertyName As String = Me.GetPropertyMap(ColumnMapObject, objdCol.ColumnName)
 
                 Try
                     ' Unlike MapData, every column here must have a matching property. A missing

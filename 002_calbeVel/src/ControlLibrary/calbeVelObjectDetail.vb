@@ -127,11 +127,11 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In WarehouseToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            ' The mapped name serves both as the label text and as the property name looked up by
-            ' reflection. A column whose mapped name is not a public property of the object gets
-            ' no row.
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapWarehouses, curCol.ColumnName)
-            ' GetColumnMap sits outside this Try, so only reflection and control-building failures
+            ' The property the column maps to serves both as the label text and as the property
+            ' name looked up by reflection. A column whose mapped name is not a public property of
+            ' the object gets no row.
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapWarehouses, curCol.ColumnName)
+            ' GetPropertyMap sits outside this Try, so only reflection and control-building failures
             ' are rewrapped with the column name.
             Try
                 Dim pinfo As PropertyInfo
@@ -159,7 +159,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In LoadingDockToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapLoadingDocks, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapLoadingDocks, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = LoadingDockToDisplay.GetType.GetProperty(dc.LabelString)
@@ -184,7 +184,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In LoadingDockExceptionToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapLoadingDockExceptions, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapLoadingDockExceptions, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = LoadingDockExceptionToDisplay.GetType.GetProperty(dc.LabelString)
@@ -209,7 +209,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In ShipmentToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapShipments, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapShipments, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = ShipmentToDisplay.GetType.GetProperty(dc.LabelString)
@@ -234,7 +234,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In OrderHeaderToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapOrderHeaders, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapOrderHeaders, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = OrderHeaderToDisplay.GetType.GetProperty(dc.LabelString)
@@ -259,7 +259,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In OrderDetailToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapOrderDetails, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapOrderDetails, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = OrderDetailToDisplay.GetType.GetProperty(dc.LabelString)
@@ -285,7 +285,7 @@ Public Class calbeVelObjectDetail
         For Each curCol As DataColumn In RecurrenceToDisplay.AttachedDataRow.Table.Columns
             Dim dc As New calbeVel.UserInterface.DisplayControl
             dc.ActualDataColumn = curCol
-            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetColumnMap(SELLEREXObject.SELLEREXDatabinding.cmapRecurrences, curCol.ColumnName)
+            dc.LabelString = SELLEREXObject.SELLEREXDatabinding.GetPropertyMap(SELLEREXObject.SELLEREXDatabinding.cmapRecurrences, curCol.ColumnName)
             Try
                 Dim pinfo As PropertyInfo
                 pinfo = RecurrenceToDisplay.GetType.GetProperty(dc.LabelString)
