@@ -93,10 +93,9 @@ Partial Public Class Databinding
                 MapData(newException, newExceptionRow, datatableLoadingDockExceptions.Columns, cmapLoadingDockExceptions)
                 ' Scans every key row for each exception, so the cost grows with exceptions times
                 ' key rows. An exception with no key rows gets an empty LoadingDocks list.
-                loadingdocks = From row As DataRow In (From row1 As Object In datatableExceptionDockKeys.Rows _
-                                                       Select CType(row1, DataRow)) _
+                loadingdocks = From row As DataRow In datatableExceptionDockKeys.Rows _
                                 Where CType(row.Item("LoadingDockExceptionID"), Guid) = newException.LoadingDockExceptionID _
-                                Select CType(row.Item("LoadingDockID"), Object)
+                                Select row.Item("LoadingDockID")
                 ' Each selected value is unboxed to Guid here, so a LoadingDockID that is not a
                 ' Guid throws and aborts the whole load.
                 For Each NewLoadingDock In loadingdocks
@@ -155,10 +154,9 @@ Partial Public Class Databinding
             For Each newRecurrenceRow In datatableRecurrences.Rows
                 newRecurrence = New objRecurrence(SELLEREXObjects)
                 MapData(newRecurrence, newRecurrenceRow, datatableRecurrences.Columns, cmapRecurrences)
-                exceptionobjectids = From row As DataRow In (From row1 As Object In datatableRecurrenceObjectKeys.Rows _
-                                                             Select CType(row1, DataRow)) _
+                exceptionobjectids = From row As DataRow In datatableRecurrenceObjectKeys.Rows _
                                      Where CType(row.Item("RecurrenceID"), Guid) = newRecurrence.RecurrenceID _
-                                     Select CType(row.Item("ObjectID"), Object)
+                                     Select row.Item("ObjectID")
                 For Each newExceptionObjectID In exceptionobjectids
                     newRecurrence.RecurringObjects.Add(newExceptionObjectID)
                 Next
@@ -191,33 +189,33 @@ Partial Public Class Databinding
     ''' reload refreshes the rows already cached instead of duplicating them.
     ''' </summary>
     Private Sub LoadUnassignedOrderHeadersOLE()
-        Dim commandbuilder As OleDbDataAdapter
-        Dim dataadapter As OleDbDataAdapter
-        Dim tablename1, tablename2 As String
+        Dim orderdetailAdapter As OleDbDataAdapter
+        Dim orderheaderAdapter As OleDbDataAdapter
+        Dim orderheaderTable, orderdetailTable As String
         Dim query As String
 
-        tablename1 = GetTableName(GetType(objOrderHeader))
-        tablename2 = GetTableName(GetType(objOrderDetail))
+        orderheaderTable = GetTableName(GetType(objOrderHeader))
+        orderdetailTable = GetTableName(GetType(objOrderDetail))
 
         'Load OrderHeaders
-        query = "SELECT " & tablename1 & ".* FROM " & tablename1 & _
+        query = "SELECT " & orderheaderTable & ".* FROM " & orderheaderTable & _
                 " WHERE " & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = '{" & Guid.Empty.ToString & "}'" & _
                 " ORDER BY " & GetColumnMap(cmapOrderHeaders, "OrderEntryID")
-        dataadapter = New OleDbDataAdapter(query, ConnectionString)
-        dataadapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
-        dataadapter.Fill(datatableOrderHeaders)
+        orderheaderAdapter = New OleDbDataAdapter(query, ConnectionString)
+        orderheaderAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
+        orderheaderAdapter.Fill(datatableOrderHeaders)
 
 
         ' Joining to the headers with the same ShipmentID filter loads only the lines that belong
         ' to the headers loaded above.
-        query = "SELECT " & tablename2 & ".* FROM (" & tablename2 & " INNER JOIN " & tablename1 & _
-                " ON " & tablename2 & "." & GetColumnMap(cmapOrderDetails, "OrderID") & " = " & _
-                tablename1 & "." & GetColumnMap(cmapOrderHeaders, "OrderID") & ")" & _
-                " WHERE " & tablename1 & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = '{" & Guid.Empty.ToString & "}'" & _
-                " ORDER BY " & tablename2 & "." & GetColumnMap(cmapOrderDetails, "LineNumber")
-        commandbuilder = New OleDbDataAdapter(query, ConnectionString)
-        commandbuilder.MissingSchemaAction = MissingSchemaAction.AddWithKey
-        commandbuilder.Fill(datatableOrderDetails)
+        query = "SELECT " & orderdetailTable & ".* FROM (" & orderdetailTable & " INNER JOIN " & orderheaderTable & _
+                " ON " & orderdetailTable & "." & GetColumnMap(cmapOrderDetails, "OrderID") & " = " & _
+                orderheaderTable & "." & GetColumnMap(cmapOrderHeaders, "OrderID") & ")" & _
+                " WHERE " & orderheaderTable & "." & GetColumnMap(cmapOrderHeaders, "ShipmentID") & " = '{" & Guid.Empty.ToString & "}'" & _
+                " ORDER BY " & orderdetailTable & "." & GetColumnMap(cmapOrderDetails, "LineNumber")
+        orderdetailAdapter = New OleDbDataAdapter(query, ConnectionString)
+        orderdetailAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
+        orderdetailAdapter.Fill(datatableOrderDetails)
     End Sub
 
 #End Region
@@ -229,92 +227,92 @@ Partial Public Class Databinding
     ''' trailing-separator trims would cut into the SQL keywords.
     ''' </summary>
     Private Sub dcbOLEDBOrderHeader()
-        Dim colname1 As String = GetColumnMap(cmapOrderHeaders, "OrderID")
+        Dim orderIDColumn As String = GetColumnMap(cmapOrderHeaders, "OrderID")
 
         Try
-            Dim updcom As New OleDbCommand
-            Dim srca As String = "UPDATE " & GetTableName(GetType(objOrderHeader)) & " SET "
+            Dim oledbupdate As New OleDbCommand
+            Dim sql As String = "UPDATE " & GetTableName(GetType(objOrderHeader)) & " SET "
             Dim datacol As Data.DataColumn
             ' OLE DB binds ? placeholders by position, not by ParameterName, so parameters are
             ' added in the same column order that the placeholders are written.
             For Each datacol In datatableOrderHeaders.Columns
-                srca = srca & datacol.ColumnName & " = ?, "
-                Dim srcb As New OleDbParameter
-                srcb.DbType = GetOLEDBType(datacol.DataType)
-                srcb.Direction = ParameterDirection.Input
-                srcb.ParameterName = datacol.ColumnName
-                srcb.SourceColumn = datacol.ColumnName
+                sql = sql & datacol.ColumnName & " = ?, "
+                Dim oledbparam As New OleDbParameter
+                oledbparam.DbType = GetOLEDBType(datacol.DataType)
+                oledbparam.Direction = ParameterDirection.Input
+                oledbparam.ParameterName = datacol.ColumnName
+                oledbparam.SourceColumn = datacol.ColumnName
                 ' DataColumn.MaxLength is -1 for non-string columns.
-                srcb.Size = datacol.MaxLength
-                srcb.SourceVersion = DataRowVersion.Current
-                updcom.Parameters.Add(srcb)
+                oledbparam.Size = datacol.MaxLength
+                oledbparam.SourceVersion = DataRowVersion.Current
+                oledbupdate.Parameters.Add(oledbparam)
             Next
             ' The WHERE clause has one ? for the key, so only the key's original value is bound.
             For Each datacol In datatableOrderHeaders.Columns
-                If datacol.ColumnName <> colname1 Then Continue For
-                Dim srcb As New OleDbParameter
-                srcb.DbType = GetOLEDBType(datacol.DataType)
-                srcb.Direction = ParameterDirection.Input
-                srcb.ParameterName = "original_" & datacol.ColumnName
-                srcb.SourceColumn = datacol.ColumnName
-                srcb.Size = datacol.MaxLength
+                If datacol.ColumnName <> orderIDColumn Then Continue For
+                Dim oledbparam As New OleDbParameter
+                oledbparam.DbType = GetOLEDBType(datacol.DataType)
+                oledbparam.Direction = ParameterDirection.Input
+                oledbparam.ParameterName = "original_" & datacol.ColumnName
+                oledbparam.SourceColumn = datacol.ColumnName
+                oledbparam.Size = datacol.MaxLength
                 ' Original values are bound so a row can still be matched by the key it was loaded
                 ' with, even after the key was edited.
-                srcb.SourceVersion = DataRowVersion.Original
-                updcom.Parameters.Add(srcb)
+                oledbparam.SourceVersion = DataRowVersion.Original
+                oledbupdate.Parameters.Add(oledbparam)
             Next
 
             ' Strips the trailing ", ", e.g. "SET A = ?, B = ?, " becomes "SET A = ?, B = ?".
-            srca = srca.Remove(srca.Length - 2)
-            srca = srca & " WHERE (" & colname1 & " = ?)"
+            sql = sql.Remove(sql.Length - 2)
+            sql = sql & " WHERE (" & orderIDColumn & " = ?)"
 
-            updcom.CommandText = srca
+            oledbupdate.CommandText = sql
             ' Each command gets its own closed connection. DataAdapter.Update opens and closes a
             ' closed connection around each call.
-            updcom.Connection = New OleDbConnection(ConnectionString)
-            dataadapterOrderHeaders.UpdateCommand = updcom
+            oledbupdate.Connection = New OleDbConnection(ConnectionString)
+            dataadapterOrderHeaders.UpdateCommand = oledbupdate
 
         Catch ex As Exception
             Throw New Exception("Error adding Update Command to dataadapterOrderHeader", ex)
         End Try
 
         Try
-            Dim inscom As New OleDbCommand
-            Dim srcd As String = ""
-            Dim srca As String = "INSERT INTO " & GetTableName(GetType(objOrderHeader)) & " ("
+            Dim oledbinsert As New OleDbCommand
+            Dim sqlVALUES As String = ""
+            Dim sql As String = "INSERT INTO " & GetTableName(GetType(objOrderHeader)) & " ("
             Dim datacol As Data.DataColumn
             For Each datacol In datatableOrderHeaders.Columns
-                srca = srca & datacol.ColumnName & ", "
-                srcd = srcd & "?, "
-                Dim srcb As New OleDbParameter
-                srcb.DbType = GetOLEDBType(datacol.DataType)
-                srcb.Direction = ParameterDirection.Input
-                srcb.ParameterName = datacol.ColumnName
-                srcb.SourceColumn = datacol.ColumnName
-                srcb.Size = datacol.MaxLength
-                inscom.Parameters.Add(srcb)
+                sql = sql & datacol.ColumnName & ", "
+                sqlVALUES = sqlVALUES & "?, "
+                Dim oledbparam As New OleDbParameter
+                oledbparam.DbType = GetOLEDBType(datacol.DataType)
+                oledbparam.Direction = ParameterDirection.Input
+                oledbparam.ParameterName = datacol.ColumnName
+                oledbparam.SourceColumn = datacol.ColumnName
+                oledbparam.Size = datacol.MaxLength
+                oledbinsert.Parameters.Add(oledbparam)
             Next
             ' Both lists end in ", ", so both lose their last two characters before they are
             ' joined.
-            srca = srca.Remove(srca.Length - 2)
-            srcd = srcd.Remove(srcd.Length - 2)
-            srca = srca & ") VALUES(" & srcd & ")"
-            inscom.CommandText = srca
-            inscom.Connection = New OleDbConnection(ConnectionString)
-            dataadapterOrderHeaders.InsertCommand = inscom
+            sql = sql.Remove(sql.Length - 2)
+            sqlVALUES = sqlVALUES.Remove(sqlVALUES.Length - 2)
+            sql = sql & ") VALUES(" & sqlVALUES & ")"
+            oledbinsert.CommandText = sql
+            oledbinsert.Connection = New OleDbConnection(ConnectionString)
+            dataadapterOrderHeaders.InsertCommand = oledbinsert
 
         Catch ex As Exception
             Throw New Exception("Error adding Insert Command to dataadapterOrderHeader", ex)
         End Try
 
         Try
-            Dim delcom As New OleDbCommand
+            Dim oledbdelete As New OleDbCommand
             ' The @ name is only a label, because OLE DB binds this single parameter by position.
-            Dim srcp As New OleDbParameter("@" & colname1, OleDbType.Guid, 0, colname1)
-            delcom.Parameters.Add(srcp)
-            delcom.CommandText = "DELETE FROM " & GetTableName(GetType(objOrderHeader)) & " WHERE (" & colname1 & " = @" & colname1 & ")"
-            delcom.Connection = New OleDbConnection(ConnectionString)
-            dataadapterOrderHeaders.DeleteCommand = delcom
+            Dim keyparam As New OleDbParameter("@" & orderIDColumn, OleDbType.Guid, 0, orderIDColumn)
+            oledbdelete.Parameters.Add(keyparam)
+            oledbdelete.CommandText = "DELETE FROM " & GetTableName(GetType(objOrderHeader)) & " WHERE (" & orderIDColumn & " = @" & orderIDColumn & ")"
+            oledbdelete.Connection = New OleDbConnection(ConnectionString)
+            dataadapterOrderHeaders.DeleteCommand = oledbdelete
 
         Catch ex As Exception
             Throw New Exception("Error adding Delete Command to dataadapterOrderHeader", ex)

@@ -67,29 +67,29 @@ Partial Public Class Databinding
         End Try
 
         Try
-            Dim oledpInsertCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand
+            Dim oledbInsertCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand
 
-            Dim oleInsertCommandMode As String = ""
+            Dim oledbInsertCommandValues As String = ""
             Dim oledbInsertCommandText As String = "INSERT INTO " & GetTableName(GetType(objOrderDetail)) & " ("
             For Each dc As DataColumn In Me.datatableOrderDetails.Columns
                 oledbInsertCommandText = oledbInsertCommandText & dc.ColumnName & ", "
-                oleInsertCommandMode = oleInsertCommandMode & "?, "
+                oledbInsertCommandValues = oledbInsertCommandValues & "?, "
                 Dim param As OleDb.OleDbParameter = New OleDb.OleDbParameter
                 param.DbType = GetOLEDBType(dc.DataType)
                 param.Direction = ParameterDirection.Input
                 param.ParameterName = dc.ColumnName
                 param.SourceColumn = dc.ColumnName
                 param.Size = dc.MaxLength
-                oledpInsertCommand.Parameters.Add(param)
+                oledbInsertCommand.Parameters.Add(param)
             Next
             oledbInsertCommandText = oledbInsertCommandText.Remove(oledbInsertCommandText.Length - 2)
             ' With no columns the placeholder list is empty, so Remove throws and the wrap below
             ' reports it as an insert error.
-            oleInsertCommandMode = oleInsertCommandMode.Remove(oleInsertCommandMode.Length - 2)
-            oledbInsertCommandText = oledbInsertCommandText & ") VALUES(" & oleInsertCommandMode & ")"
-            oledpInsertCommand.CommandText = oledbInsertCommandText
-            oledpInsertCommand.Connection = New OleDb.OleDbConnection(Me.ConnectionString)
-            Me.dataadapterOrderDetails.InsertCommand = oledpInsertCommand
+            oledbInsertCommandValues = oledbInsertCommandValues.Remove(oledbInsertCommandValues.Length - 2)
+            oledbInsertCommandText = oledbInsertCommandText & ") VALUES(" & oledbInsertCommandValues & ")"
+            oledbInsertCommand.CommandText = oledbInsertCommandText
+            oledbInsertCommand.Connection = New OleDb.OleDbConnection(Me.ConnectionString)
+            Me.dataadapterOrderDetails.InsertCommand = oledbInsertCommand
         Catch ex As Exception
             Throw New Exception("Error adding Insert Command to dataadapterOrderDetail", ex)
         End Try
@@ -99,9 +99,9 @@ Partial Public Class Databinding
             Dim oledbDeleteCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand
 
             ' The primary key is bound as a Guid, with the key column as its source.
-            Dim paramFK As OleDb.OleDbParameter = New OleDb.OleDbParameter("@" & strColumnMapPK, OleDb.OleDbType.Guid, 0, strColumnMapPK)
+            Dim paramPK As OleDb.OleDbParameter = New OleDb.OleDbParameter("@" & strColumnMapPK, OleDb.OleDbType.Guid, 0, strColumnMapPK)
 
-            oledbDeleteCommand.Parameters.Add(paramFK)
+            oledbDeleteCommand.Parameters.Add(paramPK)
             oledbDeleteCommand.CommandText = "DELETE FROM " & GetTableName(GetType(objOrderDetail)) & " WHERE (" & strColumnMapPK & " = @" & strColumnMapPK & ")"
             oledbDeleteCommand.Connection = New OleDb.OleDbConnection(Me.ConnectionString)
             Me.dataadapterOrderDetails.DeleteCommand = oledbDeleteCommand

@@ -816,7 +816,7 @@ Public Class FrameworkObjects
 
         Private l_ShipmentID As Guid
         Private l_LoadingDockID As Guid
-        Private l_Description As String = ""
+        Private l_Description As String = ShipmentDescription
         Private l_SchedStartTime As Date
         Private l_SchedEndTime As Date
         Private l_ShipmentType As ShipmentTypes = FrameworkObjects.ShipmentType
