@@ -276,14 +276,13 @@ Public Class BusinessRuleObjects
     ''' <summary>
     ''' A warning is added for each order line whose cargo type the shipment's dock does not accept.
     ''' </summary>
-    Public Shared Sub DockTypeProximityTest(ByRef reguestObject As BusinessRuleRequest, ByRef responseObject As BusinessRuleResponse)
+    Public Shared Sub DockTypeProximityTest(ByRef requestObject As BusinessRuleRequest, ByRef responseObject As BusinessRuleResponse)
         Try
             ' View and Remove requests pass every rule without a check.
-            If reguestObject.Action = RequestAction.Add Or reguestObject.Action = RequestAction.Change Then
+            If requestObject.Action = RequestAction.Add Or requestObject.Action = RequestAction.Change Then
                 'Can be called by exception or shipment
-                Dim myShipment As objShipment = CType(reguestObject.Source, objShipment)
+                Dim myShipment As objShipment = CType(requestObject.Source, objShipment)
                 Dim myDock As objLoadingDock = g_sellerexObjects.GetLoadingDockFromGUID(myShipment.LoadingDockID)
-                Dim myWarehouse As objWarehouse = g_sellerexObjects.GetWarehouseFromGUID(myDock.WarehouseID)
 
                 ' A dock with no cargo types listed accepts everything, and no check is made.
                 If myDock.CargoTypes.Count > 0 Then
@@ -325,10 +324,9 @@ Public Class BusinessRuleObjects
                     ' Candidates are docks within BreakoutDockQty places on either side, not
                     ' counting this dock. For example, ordinal 5 with a quantity of 2 gives
                     ' ordinals 3, 4, 6 and 7.
-                    With myWarehouse.LoadingDocks.Where(Function(getDock) getDock.WarehouseOrdinal <= myDock.WarehouseOrdinal + myShipment.BreakoutDockQty And getDock.WarehouseOrdinal >= myDock.WarehouseOrdinal - myShipment.BreakoutDockQty And getDock.WarehouseOrdinal <> myDock.WarehouseOrdinal).Select(Function(getDock) getDock)
+                    With myWarehouse.LoadingDocks.Where(Function(getDock) getDock.WarehouseOrdinal <= myDock.WarehouseOrdinal + myShipment.BreakoutDockQty And getDock.WarehouseOrdinal >= myDock.WarehouseOrdinal - myShipment.BreakoutDockQty And getDock.WarehouseOrdinal <> myDock.WarehouseOrdinal)
                         For Each dock As objLoadingDock In .ToArray
-                            Dim myConflicts As New shipmentConflicts
-                            myConflicts = testShipmentConflict(myShipment, dock)
+                            Dim myConflicts As shipmentConflicts = testShipmentConflict(myShipment, dock)
                             ' A dock stays a candidate only when it has no conflicting shipments.
                             ' Exception conflicts on that dock are not checked here.
                             If myConflicts.conflictingShipments.Count = 0 Then
@@ -357,10 +355,9 @@ Public Class BusinessRuleObjects
                                         rr2Dock = testDock
                                 End Select
                             Next
-                            Dim ltrOrdinal As Boolean = True
                             ' Select Case True picks the first case that is True, so the order of
                             ' the cases is the order of preference.
-                            Select Case ltrOrdinal
+                            Select Case True
                                 Case (lDock IsNot Nothing) And (rDock IsNot Nothing)
                                     breakOutDocks.Add(lDock)
                                     breakOutDocks.Add(rDock)
@@ -405,10 +402,9 @@ Public Class BusinessRuleObjects
                 'Ensure this shipment creation does not conflict with any other shipments...
                 Dim myDock As objLoadingDock = g_sellerexObjects.GetLoadingDockFromGUID(myShipment.LoadingDockID)
 
-                Dim myConflicts As New shipmentConflicts
                 ' One call collects shipment, exception and recurring exception conflicts for the
                 ' shipment's own dock.
-                myConflicts = testShipmentConflict(myShipment, myDock)
+                Dim myConflicts As shipmentConflicts = testShipmentConflict(myShipment, myDock)
 
                 If myConflicts.conflictingShipments.Count > 0 Then
                     responseObject.Responses.Add("Shipment Conflicts with another shipment(s)")
@@ -438,15 +434,15 @@ Public Class BusinessRuleObjects
         Try
             If requestObject.Action = RequestAction.Add Or requestObject.Action = RequestAction.Change Then
                 Dim checkException As objLoadingDockException = CType(requestObject.Source, objLoadingDockException)
-                Dim newConflicts As New LoadingDockExceptionConflicts
+                Dim newConflicts As LoadingDockExceptionConflicts
                 ' When an "AddedDock" option is passed, only that newly linked dock is checked.
                 ' Otherwise every dock on the exception is checked. getParamater returns Nothing
                 ' for a missing key.
-                Dim AdddedLoadingDock As objLoadingDock = requestObject.Options.getParamater("AddedDock")
+                Dim AddedLoadingDock As objLoadingDock = requestObject.Options.getParamater("AddedDock")
                 Dim loadingDocks As New List(Of objLoadingDock)
-                If Not (AdddedLoadingDock Is Nothing) Then
+                If Not (AddedLoadingDock Is Nothing) Then
                     'New Object Added 
-                    loadingDocks.Add(AdddedLoadingDock)
+                    loadingDocks.Add(AddedLoadingDock)
                 Else
                     For Each dockGUID As Guid In checkException.LoadingDocks
                         loadingDocks.Add(g_sellerexObjects.GetLoadingDockFromGUID(dockGUID))
@@ -499,12 +495,12 @@ Public Class BusinessRuleObjects
                 Dim checkException As objRecurrence = CType(requestObject.Source, objRecurrence)
                 ' Recurrences for any other object type pass without a check.
                 If checkException.ObjectType = RecurrenceObjectType.DockException Then
-                    Dim newConflicts As New LoadingDockExceptionConflicts
-                    Dim AdddedLoadingDock As objLoadingDock = requestObject.Options.getParamater("AddedDock")
+                    Dim newConflicts As LoadingDockExceptionConflicts
+                    Dim AddedLoadingDock As objLoadingDock = requestObject.Options.getParamater("AddedDock")
                     Dim loadingDocks As New List(Of objLoadingDock)
-                    If Not (AdddedLoadingDock Is Nothing) Then
+                    If Not (AddedLoadingDock Is Nothing) Then
                         'New Object Added 
-                        loadingDocks.Add(AdddedLoadingDock)
+                        loadingDocks.Add(AddedLoadingDock)
                     Else
                         ' For loading-dock recurrences, RecurringObjects is read as a list of dock
                         ' GUIDs.
