@@ -18,8 +18,8 @@ Class MelteDor
            Me.Loaded
 
         If (theMovies.movies2Play.Count > 0) Then
-            For Each Movie2Play In theMovies.movies2Play
-                ComboBoxPlayList.Items.Add(Movie2Play.movieDescription)
+            For Each movie In theMovies.movies2Play
+                ComboBoxPlayList.Items.Add(movie.movieDescription)
             Next
             ' Selecting the first entry raises SelectionChanged, which starts playback. With an
             ' empty list only the message shows.
@@ -37,9 +37,9 @@ Class MelteDor
             MediaElementContent.MediaEnded
         Dim moviesNotPlayed As IEnumerable(Of Movie2Play)
         moviesNotPlayed = _
-            From theMovies As Movie2Play In theMovies.movies2Play _
-            Where theMovies.moviePlayed = False _
-            Select theMovies
+            From movie As Movie2Play In theMovies.movies2Play _
+            Where movie.moviePlayed = False _
+            Select movie
         If (moviesNotPlayed.Count > 0) Then
             ' Setting SelectedIndex raises SelectionChanged, which starts the item through
             ' playMovie. The index is valid only while the drop-down holds the descriptions in
