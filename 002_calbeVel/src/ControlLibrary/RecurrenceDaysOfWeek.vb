@@ -66,15 +66,15 @@ Public Class RecurrenceDaysOfWeek
     ''' </summary>
     Public Sub ApplyChecks()
 
-        Dim _byte As Byte
+        Dim dayOfWeek As Byte
 
         ' Clearing first leaves days that are missing from the array unchecked.
         ClearChecks()
 
         If Not Me.DaysOfWeek Is Nothing Then
-            For Each _byte In Me.DaysOfWeek
+            For Each dayOfWeek In Me.DaysOfWeek
                 ' Codes outside 1 to 7 are skipped, and a repeated code checks the same box again.
-                Select Case _byte
+                Select Case dayOfWeek
                     Case 1
                         ckbMonday.Checked = True
                     Case 2

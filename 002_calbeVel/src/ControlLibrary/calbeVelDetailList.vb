@@ -261,10 +261,9 @@ Public Class calbeVelDetailList
                     ' through mySELLEREXObjects, so the item shows the cargo type's description and can
                     ' be clicked. Any other Guid property is shown as raw text.
                     If properties(Counter).Name = "CargoTypeID" Then
-                        Dim CurrentProperty As objCargoType
-                        CurrentProperty = mySELLEREXObjects.GetCargoFromGUID(CType(properties(Counter).GetValue(calbeVelFrameObject, Nothing), System.Guid))
-                        Dim li As New Dbi.WinControl.dbiNodeItem(CurrentProperty.Description)
-                        li.Tag = CurrentProperty
+                        Dim CurrentCargoType As objCargoType = mySELLEREXObjects.GetCargoFromGUID(CType(properties(Counter).GetValue(calbeVelFrameObject, Nothing), System.Guid))
+                        Dim li As New Dbi.WinControl.dbiNodeItem(CurrentCargoType.Description)
+                        li.Tag = CurrentCargoType
                         Node.Items.Add(li)
                     Else
                         ' Items added as plain text carry no Tag.
@@ -284,8 +283,7 @@ Public Class calbeVelDetailList
                                     ' identities, so changing the calbeVel assembly version or
                                     ' running on a different mscorlib version stops the match.
                                     Case "System.Collections.Generic.List`1[[calbeVel.FrameworkObjects+objLoadingDock, calbeVel, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null]]"
-                                        Dim LoadingDocks As New List(Of objLoadingDock)
-                                        LoadingDocks = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        Dim LoadingDocks As List(Of objLoadingDock) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each LoadingDock As objLoadingDock In LoadingDocks
                                             Dim li As New Dbi.WinControl.dbiNodeItem(LoadingDock.Description)
                                             li.Tag = LoadingDock
@@ -293,8 +291,7 @@ Public Class calbeVelDetailList
                                         Next
                                         DbiList1.Items.Add(Node)
                                     Case "System.Collections.Generic.List`1[[calbeVel.FrameworkObjects+objShipment, calbeVel, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null]]"
-                                        Dim Shipments As New List(Of objShipment)
-                                        Shipments = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        Dim Shipments As List(Of objShipment) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each Shipment As objShipment In Shipments
                                             Dim li As New Dbi.WinControl.dbiNodeItem(Shipment.Description)
                                             li.Tag = Shipment
@@ -302,8 +299,7 @@ Public Class calbeVelDetailList
                                         Next
                                         DbiList1.Items.Add(Node)
                                     Case "System.Collections.Generic.List`1[[calbeVel.FrameworkObjects+objLoadingDockException, calbeVel, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null]]"
-                                        Dim LoadingDockExceptions As New List(Of objLoadingDockException)
-                                        LoadingDockExceptions = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        Dim LoadingDockExceptions As List(Of objLoadingDockException) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each LoadingDockException As objLoadingDockException In LoadingDockExceptions
                                             Dim li As New Dbi.WinControl.dbiNodeItem(LoadingDockException.Description)
                                             li.Tag = LoadingDockException
@@ -311,8 +307,7 @@ Public Class calbeVelDetailList
                                         Next
                                         DbiList1.Items.Add(Node)
                                     Case "System.Collections.Generic.List`1[[calbeVel.FrameworkObjects+objOrderHeader, calbeVel, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null]]"
-                                        Dim OrderHeaders As New List(Of objOrderHeader)
-                                        OrderHeaders = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        Dim OrderHeaders As List(Of objOrderHeader) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each OrderHeader As objOrderHeader In OrderHeaders
                                             Dim li As New Dbi.WinControl.dbiNodeItem(OrderHeader.OrderEntryID)
                                             li.Tag = OrderHeader
@@ -320,8 +315,7 @@ Public Class calbeVelDetailList
                                         Next
                                         DbiList1.Items.Add(Node)
                                     Case "System.Collections.Generic.List`1[[calbeVel.FrameworkObjects+objOrderDetail, calbeVel, Version=1.0.0.0, Culture=neutral, PublicKeyToken=null]]"
-                                        Dim OrderDetails As New List(Of objOrderDetail)
-                                        OrderDetails = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        Dim OrderDetails As List(Of objOrderDetail) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                         For Each OrderDetail As objOrderDetail In OrderDetails
                                             Dim li As New Dbi.WinControl.dbiNodeItem(CStr(OrderDetail.LineNumber))
                                             li.Tag = OrderDetail
@@ -329,15 +323,12 @@ Public Class calbeVelDetailList
                                         Next
                                         DbiList1.Items.Add(Node)
                                     Case "System.Collections.Generic.List`1[[System.Guid, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
-                                        Dim isLoadingDock As Boolean = True
-                                        ' isLoadingDock is always True, so each test reads as
-                                        ' "declaring type name contains". objLoadingDockException
-                                        ' must be tested before objLoadingDock, because the
-                                        ' shorter name is a substring of the longer one and would
-                                        ' catch exception properties too.
-                                        If isLoadingDock = properties(Counter).DeclaringType.Name.Contains("objLoadingDockException") Then
-                                            Dim LoadingDocks As New List(Of System.Guid)
-                                            LoadingDocks = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        ' objLoadingDockException must be tested before
+                                        ' objLoadingDock, because the shorter name is a substring
+                                        ' of the longer one and would catch exception properties
+                                        ' too.
+                                        If properties(Counter).DeclaringType.Name.Contains("objLoadingDockException") Then
+                                            Dim LoadingDocks As List(Of System.Guid) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                             For Each LoadingDock As System.Guid In LoadingDocks
                                                 Dim curLoadingDock As objLoadingDock = mySELLEREXObjects.GetLoadingDockFromGUID(LoadingDock)
                                                 Dim li As New Dbi.WinControl.dbiNodeItem(curLoadingDock.Description)
@@ -345,9 +336,8 @@ Public Class calbeVelDetailList
                                                 Node.Items.Add(li)
                                             Next
                                             DbiList1.Items.Add(Node)
-                                        ElseIf isLoadingDock = properties(Counter).DeclaringType.Name.Contains("objLoadingDock") Then
-                                            Dim CargoTypes As New List(Of System.Guid)
-                                            CargoTypes = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        ElseIf properties(Counter).DeclaringType.Name.Contains("objLoadingDock") Then
+                                            Dim CargoTypes As List(Of System.Guid) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                             For Each CargoType As System.Guid In CargoTypes
                                                 Dim curCargoType As objCargoType = mySELLEREXObjects.GetCargoFromGUID(CargoType)
                                                 Dim li As New Dbi.WinControl.dbiNodeItem(curCargoType.Description)
@@ -355,9 +345,8 @@ Public Class calbeVelDetailList
                                                 Node.Items.Add(li)
                                             Next
                                             DbiList1.Items.Add(Node)
-                                        ElseIf isLoadingDock = properties(Counter).DeclaringType.Name.Contains("objRecurrence") Then
-                                            Dim LoadingDocks As New List(Of System.Guid)
-                                            LoadingDocks = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        ElseIf properties(Counter).DeclaringType.Name.Contains("objRecurrence") Then
+                                            Dim RecurringObjectIDs As List(Of System.Guid) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
                                             Dim RecurrenceObjectTypeProperty As FrameworkObjects.RecurrenceObjectType
                                             ' The first property of type RecurrenceObjectType
                                             ' decides how the GUIDs are resolved.
@@ -373,7 +362,7 @@ Public Class calbeVelDetailList
                                             ' still adds the header, with no children.
                                             Select Case RecurrenceObjectTypeProperty
                                                 Case FrameworkObjects.RecurrenceObjectType.DockException
-                                                    For Each LoadingDock As System.Guid In LoadingDocks
+                                                    For Each LoadingDock As System.Guid In RecurringObjectIDs
                                                         Dim currentLoadingDock As objLoadingDock = mySELLEREXObjects.GetLoadingDockFromGUID(LoadingDock)
                                                         Dim li As New Dbi.WinControl.dbiNodeItem(currentLoadingDock.Description)
                                                         li.Tag = currentLoadingDock
@@ -382,7 +371,7 @@ Public Class calbeVelDetailList
                                                 Case FrameworkObjects.RecurrenceObjectType.Shipment
                                                     ' In this branch the GUIDs are resolved as
                                                     ' shipments.
-                                                    For Each Shipment As System.Guid In LoadingDocks
+                                                    For Each Shipment As System.Guid In RecurringObjectIDs
                                                         Dim CurrentShipment As objShipment = mySELLEREXObjects.GetShipmentFromGUID(Shipment)
                                                         Dim li As New Dbi.WinControl.dbiNodeItem(CurrentShipment.Description)
                                                         li.Tag = CurrentShipment
@@ -394,10 +383,9 @@ Public Class calbeVelDetailList
                                     ' Dates are shown with ToString, so the format follows the
                                     ' current culture. These items have no Tag.
                                     Case "System.Collections.Generic.List`1[[System.DateTime, mscorlib, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089]]"
-                                        Dim Dates As New List(Of System.DateTime)
-                                        Dates = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
-                                        For Each LoadingDock As System.DateTime In Dates
-                                            Dim li As New Dbi.WinControl.dbiNodeItem(LoadingDock.ToString)
+                                        Dim Dates As List(Of System.DateTime) = properties(Counter).GetValue(calbeVelFrameObject, Nothing)
+                                        For Each CustomDate As System.DateTime In Dates
+                                            Dim li As New Dbi.WinControl.dbiNodeItem(CustomDate.ToString)
                                             Node.Items.Add(li)
                                         Next
                                         DbiList1.Items.Add(Node)
@@ -407,14 +395,13 @@ Public Class calbeVelDetailList
                                         Continue For
                                 End Select
                             ElseIf properties(Counter).PropertyType.FullName.Contains("System.Byte[]") Then
-                                Dim Recurrences() As Byte
-                                Recurrences = CType(properties(Counter).GetValue(calbeVelFrameObject, Nothing), System.Byte())
-                                For i As Integer = 0 To Recurrences.Count - 1
+                                Dim DaysOfWeek() As Byte = CType(properties(Counter).GetValue(calbeVelFrameObject, Nothing), System.Byte())
+                                For i As Integer = 0 To DaysOfWeek.Count - 1
                                     Dim li As New Dbi.WinControl.dbiNodeItem
                                     ' Numbering is 1 = Monday through 7 = Sunday, unlike
                                     ' System.DayOfWeek, where Sunday is 0. Any other byte adds an
                                     ' item with no text set.
-                                    Select Case Recurrences(i)
+                                    Select Case DaysOfWeek(i)
                                         Case 1
                                             li.Text = "Monday"
                                         Case 2
@@ -540,28 +527,28 @@ Public Class calbeVelDetailList
                     ' Description and the members below are reached by late binding. This file
                     ' therefore needs Option Strict Off, and a renamed member fails only at run
                     ' time.
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "Warehouse")
                 Case GetType(objLoadingDock).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "LoadingDock")
                 Case GetType(objShipment).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "Shipment")
                 Case GetType(objOrderHeader).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).OrderEntryID
+                    CurrentLink.Text = CurrentLink.Tag.OrderEntryID
                     ToolTip1.SetToolTip(CurrentLink, "Order Header")
                 Case GetType(objOrderDetail).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).LineNumber
+                    CurrentLink.Text = CurrentLink.Tag.LineNumber
                     ToolTip1.SetToolTip(CurrentLink, "Order Detail")
                 Case GetType(objCargoType).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "Cargo Type")
                 Case GetType(objLoadingDockException).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "LoadingDock Exception")
                 Case GetType(objRecurrence).ToString
-                    CurrentLink.Text = CType(CurrentLink.Tag, Object).description
+                    CurrentLink.Text = CurrentLink.Tag.description
                     ToolTip1.SetToolTip(CurrentLink, "Recurrence")
                 Case Else
             End Select

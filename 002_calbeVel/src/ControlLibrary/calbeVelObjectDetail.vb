@@ -302,14 +302,14 @@ Public Class calbeVelObjectDetail
         AddControls()
 
         'Add a Recurrence Specific control here for days of week
-        Dim rdow As RecurrenceDaysOfWeek
+        Dim daysOfWeekControl As RecurrenceDaysOfWeek
         With RecurrenceToDisplay
-            rdow = New RecurrenceDaysOfWeek(.DaysOfWeek)
+            daysOfWeekControl = New RecurrenceDaysOfWeek(.DaysOfWeek)
         End With
         ' This control gets no label and is added directly to Me.Controls rather than through
         ' ControlsToAdd. It sits 10 below the last row, at the same left edge as the other inputs.
-        rdow.Top = LastBottom + 10
-        rdow.Left = 10 + MaxLabel + 10
+        daysOfWeekControl.Top = LastBottom + 10
+        daysOfWeekControl.Left = 10 + MaxLabel + 10
 
         Dim curdc As calbeVel.UserInterface.DisplayControl
         curdc = New calbeVel.UserInterface.DisplayControl
@@ -319,14 +319,14 @@ Public Class calbeVelObjectDetail
 
         ' This DisplayControl has no ControlValue. It only tells handlers which column the control
         ' stands for.
-        rdow.Tag = curdc
+        daysOfWeekControl.Tag = curdc
 
-        AddHandler rdow.DaysOfWeekValidating, AddressOf l_DaysOfWeekValidating
+        AddHandler daysOfWeekControl.DaysOfWeekValidating, AddressOf l_DaysOfWeekValidating
 
-        Me.Controls.Add(rdow)
+        Me.Controls.Add(daysOfWeekControl)
 
         ' LastBottom now marks the bottom of the whole form, including this extra control.
-        LastBottom = rdow.Bottom
+        LastBottom = daysOfWeekControl.Bottom
 
     End Sub
 
@@ -337,7 +337,6 @@ Public Class calbeVelObjectDetail
     '**************************************************
     Private Sub CalcControl(ByVal curCol As DataColumn, ByVal controlval As Object, ByRef curDisplayCtrl As calbeVel.UserInterface.DisplayControl)
         Dim pinfoEnum As PropertyInfo
-        Dim partnerpinfoEnum As PropertyInfo
         DeNullVal(controlval, curCol)
         ' The control kind follows the column's DataType, not the property's type. Boolean,
         ' Decimal and any other column type fall through and leave ControlType as Nothing, so no
@@ -359,14 +358,14 @@ Public Class calbeVelObjectDetail
                     NewNumericUpDown(curDisplayCtrl, controlval)
                 End If
             Case GetType(Integer).ToString
-                partnerpinfoEnum = calbeVelObjectToDisplay.GetType.GetProperty(curDisplayCtrl.LabelString)
-                If partnerpinfoEnum.PropertyType.IsEnum Then
-                    NewComboBox(curDisplayCtrl, controlval, partnerpinfoEnum)
+                pinfoEnum = calbeVelObjectToDisplay.GetType.GetProperty(curDisplayCtrl.LabelString)
+                If pinfoEnum.PropertyType.IsEnum Then
+                    NewComboBox(curDisplayCtrl, controlval, pinfoEnum)
                 Else
                     NewNumericUpDown(curDisplayCtrl, controlval)
                 End If
             Case GetType(DateTime).ToString
-                NewdbiDateTime(curDisplayCtrl, controlval)
+                NewDateTime(curDisplayCtrl, controlval)
             Case GetType(Double).ToString
                 If UseMaskForDecimals Then
                     ' This call always uses three decimal places and no currency sign.
@@ -407,9 +406,7 @@ Public Class calbeVelObjectDetail
                 End If
             Case GetType(DateTime).ToString
                 If curVal Is Nothing Then
-                    ' A time-only date literal means midnight on 1 January of year 1, which is
-                    ' DateTime.MinValue.
-                    curVal = #12:00:00 AM#
+                    curVal = Date.MinValue
                 End If
             Case GetType(Double).ToString
                 If curVal Is Nothing Then
@@ -552,16 +549,16 @@ Public Class calbeVelObjectDetail
     'Description: Sets the DisplayControlToUse variable to a zalvevikDateTime
     '           control
     '**************************************************
-    Private Sub NewdbiDateTime(ByRef DisplayControlToUse As calbeVel.UserInterface.DisplayControl, ByVal controlValue As Object)
-        Dim newdbiDate As New zalvevikDateTime(CDate(controlValue))
+    Private Sub NewDateTime(ByRef DisplayControlToUse As calbeVel.UserInterface.DisplayControl, ByVal controlValue As Object)
+        Dim newDatePicker As New zalvevikDateTime(CDate(controlValue))
 
         DisplayControlToUse.ControlValue = controlValue
 
-        newdbiDate.Width = 300
-        newdbiDate.Tag = DisplayControlToUse
-        DisplayControlToUse.ControlType = newdbiDate
+        newDatePicker.Width = 300
+        newDatePicker.Tag = DisplayControlToUse
+        DisplayControlToUse.ControlType = newDatePicker
 
-        AddHandler newdbiDate.DateValueChanged, AddressOf l_DateTimeChanged
+        AddHandler newDatePicker.DateValueChanged, AddressOf l_DateTimeChanged
     End Sub
 
     '**************************************************
@@ -615,7 +612,7 @@ Public Class calbeVelObjectDetail
 
 
         Dim curCtrl As calbeVel.UserInterface.DisplayControl
-        Dim LeftAdj As Long = 0
+        Dim NextTop As Long = 0
         Dim CurrentLabelWidth As Long = 0
         MaxLabel = 0
 
@@ -623,15 +620,15 @@ Public Class calbeVelObjectDetail
             If curCtrl.ControlType IsNot Nothing Then
                 Dim curlabel As New Label
                 curlabel.Text = curCtrl.LabelString
-                ' LeftAdj holds the running Top of the next row: each row moves down by its
+                ' NextTop holds the running Top of the next row: each row moves down by its
                 ' control's height plus 5. A 20-pixel box puts the next row at 25.
-                curlabel.Top = LeftAdj
+                curlabel.Top = NextTop
                 curlabel.Left = 10
                 curlabel.AutoSize = True
                 ' The label is not yet on a form, so its width comes from PreferredWidth rather
                 ' than Width.
                 CurrentLabelWidth = curlabel.PreferredWidth
-                LeftAdj = LeftAdj + curCtrl.ControlType.Height + 5
+                NextTop = NextTop + curCtrl.ControlType.Height + 5
                 If MaxLabel < curlabel.PreferredWidth Then
                     MaxLabel = curlabel.PreferredWidth
                 End If

@@ -599,25 +599,25 @@ Public Class dlgBusinessRule
     ''' <exclude/>
     Private Sub ObjectMenu_OrderHeaderDelete()
         Dim objObjectMenu As calbeVel.ControlLibrary.calbeVelObjectMenu = Me.l_CallingControl
-        Dim oShipmentArgs As calbeVelObjectMenu.SELLEREXObjectDeleteArgs
+        Dim oOrderHeaderArgs As calbeVelObjectMenu.SELLEREXObjectDeleteArgs
 
         Try
             'define parameters
-            oShipmentArgs = Me.l_EventArgs
+            oOrderHeaderArgs = Me.l_EventArgs
 
-            Me.ProcessRule(oShipmentArgs.argsOrderHeaderToDelete, _
+            Me.ProcessRule(oOrderHeaderArgs.argsOrderHeaderToDelete, _
             BusinessRuleObjects.RequestAction.Remove, _
             Me.l_BusinessRulesToApply, _
             "Business Rule Violation(s)... " & vbNewLine & _
                         "Do you want to override and allow the Order to be Deleted?", Me.ParentForm)
-            oShipmentArgs.AllowDelete = Me.Allow
+            oOrderHeaderArgs.AllowDelete = Me.Allow
 
             'after rules change the data
-            If oShipmentArgs.AllowDelete Then
+            If oOrderHeaderArgs.AllowDelete Then
                 ' The owning shipment is looked up from the order's ShipmentID and passed to
                 ' Remove.
-                oShipmentArgs.argsOrderHeaderToDelete.Remove(oShipmentArgs.argsSELLEREXObject.GetShipmentFromGUID( _
-                                                            oShipmentArgs.argsOrderHeaderToDelete.ShipmentID))
+                oOrderHeaderArgs.argsOrderHeaderToDelete.Remove(oOrderHeaderArgs.argsSELLEREXObject.GetShipmentFromGUID( _
+                                                            oOrderHeaderArgs.argsOrderHeaderToDelete.ShipmentID))
                 objObjectMenu.TriggerUpdateDataTimer()
             End If
 
@@ -734,17 +734,17 @@ Public Class dlgBusinessRule
             oLoadingDockArgs = Me.l_EventArgs
 
             'define parameters
-            Dim businessruleParamenters As New BusinessRuleObjects.BusinessRuleRequestParameters
+            Dim businessruleParameters As New BusinessRuleObjects.BusinessRuleRequestParameters
             ' The rules receive the exception rather than the dock, so the added dock is passed
             ' separately under the key "AddedDock". Renaming the key changes what the rules
             ' receive.
-            businessruleParamenters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
+            businessruleParameters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
 
             'Business Rule, check if the loadingdock is not added in a block off time
             Me.ProcessRule(oLoadingDockArgs.argsLoadingDockException, BusinessRuleObjects.RequestAction.Add, _
                 Me.l_BusinessRulesToApply, _
                 "Business Rule Violation(s)... " & vbNewLine & _
-                            "Do you want to override and allow the Loading Dock to be add to the Exception?", Me.ParentForm, businessruleParamenters)
+                            "Do you want to override and allow the Loading Dock to be add to the Exception?", Me.ParentForm, businessruleParameters)
             oLoadingDockArgs.AllowAdd = Me.Allow
 
             'after rules change the data
@@ -801,15 +801,15 @@ Public Class dlgBusinessRule
             ' define parameters
             oLoadingDockArgs = Me.l_EventArgs
             'define parameters
-            Dim businessruleParamenters As New BusinessRuleObjects.BusinessRuleRequestParameters
+            Dim businessruleParameters As New BusinessRuleObjects.BusinessRuleRequestParameters
             ' As with the single exception, the rules check the recurrence, and the added dock
             ' travels under "AddedDock".
-            businessruleParamenters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
+            businessruleParameters.collParams.Add("AddedDock", oLoadingDockArgs.argsLoadingDock)
 
             'Business Rule, check if the loadingdock is not added in an exception, recurrence
             Me.ProcessRule(oLoadingDockArgs.argsRecurrence, BusinessRuleObjects.RequestAction.Add, Me.l_BusinessRulesToApply, _
                             "Business Rule Violation(s)... " & vbNewLine & _
-                         "Do you want to override and allow the Loading Dock to be added to the recurring Exception?", Me.ParentForm, businessruleParamenters)
+                         "Do you want to override and allow the Loading Dock to be added to the recurring Exception?", Me.ParentForm, businessruleParameters)
             oLoadingDockArgs.AllowAdd = Me.Allow
 
             'after rules change the data

@@ -11,7 +11,7 @@ Public Class dlgSELLEREXObjectDetail
     ''' Pre-edit property values of ObjectToDisplay, keyed by property name. CacheProperties fills
     ''' it and ResetProperties writes it back.
     ''' </summary>
-    Dim l_HashTable As New Generic.Dictionary(Of String, Object)
+    Dim l_CachedProperties As New Generic.Dictionary(Of String, Object)
 
 #Region "Public Properties"
 
@@ -146,9 +146,9 @@ Public Class dlgSELLEREXObjectDetail
     End Sub
     Private Sub CacheProperties()
         ' Clear first, because Dictionary.Add throws on a key that already exists.
-        l_HashTable.Clear()
+        l_CachedProperties.Clear()
         For Each l_PropInfo As System.Reflection.PropertyInfo In Me.ObjectToDisplay.GetType().GetProperties()
-            l_HashTable.Add(l_PropInfo.Name, l_PropInfo.GetValue(Me.ObjectToDisplay, Nothing))
+            l_CachedProperties.Add(l_PropInfo.Name, l_PropInfo.GetValue(Me.ObjectToDisplay, Nothing))
         Next
     End Sub
     ''' <summary>
@@ -156,7 +156,7 @@ Public Class dlgSELLEREXObjectDetail
     ''' without a setter was not edited either, so it is left alone.
     ''' </summary>
     Private Sub ResetProperties()
-        For Each l_objkeyValue As Generic.KeyValuePair(Of String, Object) In l_HashTable
+        For Each l_objkeyValue As Generic.KeyValuePair(Of String, Object) In l_CachedProperties
             Dim m_PropInfo As System.Reflection.PropertyInfo = Me.ObjectToDisplay.GetType().GetProperty(l_objkeyValue.Key)
 
             If m_PropInfo.CanWrite Then m_PropInfo.SetValue(Me.ObjectToDisplay, l_objkeyValue.Value, Nothing)

@@ -22,10 +22,10 @@ Namespace UserInterface
                         ' Controls with no Tag or a non-string Tag are skipped.
                         If Not ctrl.Tag Is Nothing AndAlso ctrl.Tag.GetType Is GetType(String) Then
                             Try
-                                Dim CM As String = ParentSELLEREXObject.SELLEREXDatabinding.GetColumnMap(GetCMAP(SELLEREXObjectToUpdate, ParentSELLEREXObject), ctrl.Tag)
+                                Dim ColumnMapName As String = ParentSELLEREXObject.SELLEREXDatabinding.GetColumnMap(GetCMAP(SELLEREXObjectToUpdate, ParentSELLEREXObject), ctrl.Tag)
                                 'set row column value
                                 Try
-                                    Dim prop As System.Reflection.PropertyInfo = SELLEREXObjectToUpdate.GetType().GetProperty(CM)
+                                    Dim prop As System.Reflection.PropertyInfo = SELLEREXObjectToUpdate.GetType().GetProperty(ColumnMapName)
                                     ' Tags that map to a name the record has no property for are
                                     ' skipped.
                                     If Not prop Is Nothing Then
@@ -74,18 +74,18 @@ Namespace UserInterface
         End Function
 
         Private Shared Function GetValue(ByRef CtrlToEvaluate As Object, ByVal PropToEval As Reflection.PropertyInfo) As Object
-            Dim t As New Object
+            Dim controlValue As Object
             ' Exact type match as well; any other control, including one derived from TextBox,
             ' gives Nothing before any conversion.
             Select Case CtrlToEvaluate.GetType.ToString
                 Case GetType(TextBox).ToString
-                    t = CtrlToEvaluate.Text
+                    controlValue = CtrlToEvaluate.Text
                 Case GetType(NumericUpDown).ToString
-                    t = CtrlToEvaluate.Value
+                    controlValue = CtrlToEvaluate.Value
                 Case GetType(MaskedTextBox).ToString
-                    t = CtrlToEvaluate.Text
+                    controlValue = CtrlToEvaluate.Text
                 Case GetType(calbeVel.ControlLibrary.zalvevikDateTime).ToString
-                    t = CtrlToEvaluate.DateTimeValue
+                    controlValue = CtrlToEvaluate.DateTimeValue
                 Case Else
                     Return Nothing
             End Select
@@ -95,20 +95,19 @@ Namespace UserInterface
             Select Case PropToEval.PropertyType.FullName
                 Case GetType(System.Guid).ToString
                     ' Empty or non-Guid text throws a FormatException.
-                    Dim g As New Guid(t.ToString)
-                    Return g
+                    Return New Guid(controlValue.ToString)
                 ' NumericUpDown gives a Decimal, and CLng and CInt round half to even, so 2.5
                 ' becomes 2 and 3.5 becomes 4; empty text throws.
                 Case GetType(Long).ToString
-                    Return CLng(t)
+                    Return CLng(controlValue)
                 Case GetType(Integer).ToString
-                    Return CInt(t)
+                    Return CInt(controlValue)
                 Case GetType(Double).ToString
-                    Return CDbl(t)
+                    Return CDbl(controlValue)
                 Case GetType(System.DateTime).ToString
-                    Return CDate(t)
+                    Return CDate(controlValue)
                 Case Else
-                    Return t.ToString
+                    Return controlValue.ToString
             End Select
         End Function
 
