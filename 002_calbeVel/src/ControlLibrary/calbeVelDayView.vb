@@ -687,7 +687,7 @@ Partial Public Class calbeVelDayView
 
     ''' <summary>
     ''' Returns every day from the earlier to the later argument, inclusive, whatever order they are
-    ''' passed in. dteMaxDate ends up holding the earlier date and the loop counts up from it. For
+    ''' passed in. dteMinDate ends up holding the earlier date and the loop counts up from it. For
     ''' example, 3 Mar 08:00 and 1 Mar 08:00 give 1 Mar, 2 Mar and 3 Mar, each at 08:00, because the
     ''' earlier argument's time of day is kept.
     ''' </summary>
@@ -697,20 +697,20 @@ Partial Public Class calbeVelDayView
         Dim dteMinDate As DateTime
         Dim dteMaxDate As DateTime
         If StartDate > EndDate Then
-            dteMinDate = StartDate
-            dteMaxDate = EndDate
-        Else
-            dteMinDate = EndDate
             dteMaxDate = StartDate
+            dteMinDate = EndDate
+        Else
+            dteMaxDate = EndDate
+            dteMinDate = StartDate
         End If
 
         Dim intMin As Integer = 0
         ' DateDiff by day counts the midnights between the two values, so equal dates give 0 and a
         ' one-entry list.
-        Dim intMax As Integer = DateAndTime.DateDiff(DateInterval.Day, dteMaxDate, dteMinDate)
+        Dim intMax As Integer = DateAndTime.DateDiff(DateInterval.Day, dteMinDate, dteMaxDate)
         For i As Integer = intMin To intMax
 
-            DateList.Add(dteMaxDate.AddDays(i))
+            DateList.Add(dteMinDate.AddDays(i))
 
         Next
 
@@ -802,18 +802,18 @@ Partial Public Class calbeVelDayView
             If Not CargoTypes Is Nothing Then
                 ' Icons are placed 18 pixels apart on a strip 16 pixels high. For example, three
                 ' cargo types give a 54 by 16 bitmap.
-                Dim l_Bitmap As New Bitmap(18 * CargoTypes.Count, 16)
-                Dim g As Graphics = Graphics.FromImage(l_Bitmap)
+                Dim bm As New Bitmap(18 * CargoTypes.Count, 16)
+                Dim g As Graphics = Graphics.FromImage(bm)
 
                 Dim intWidth As Long = 0
 
                 'sort CargoTypes
                 CargoTypes.Sort()
 
-                For Each objG As Guid In CargoTypes
-                    Dim objCargo As objCargoType = Me.MainSELLEREXObjects.GetCargoFromGUID(objG)
-                    Dim byctIcon() As Byte = objCargo.Icon
-                    Dim imgTheIcon As Image = Image.FromStream(New System.IO.MemoryStream(byctIcon))
+                For Each cargoTypeID As Guid In CargoTypes
+                    Dim objCargo As objCargoType = Me.MainSELLEREXObjects.GetCargoFromGUID(cargoTypeID)
+                    Dim iconBytes() As Byte = objCargo.Icon
+                    Dim imgTheIcon As Image = Image.FromStream(New System.IO.MemoryStream(iconBytes))
 
                     g.DrawImage(imgTheIcon, intWidth, 0)
                     imgTheIcon.Dispose()
@@ -821,7 +821,7 @@ Partial Public Class calbeVelDayView
                 Next
                 g.Dispose()
 
-                Return l_Bitmap
+                Return bm
             Else
                 Return New Bitmap(16, 16)
             End If
@@ -859,12 +859,12 @@ Partial Public Class calbeVelDayView
                 End If
             ElseIf keysCurKeys = (Keys.Shift) Then
                 'select range
-                Dim dteMinDate As Date = l_LoadingDockDisplayDates(l_LoadingDockDisplayDates.Count - 1)
+                Dim dteLastDate As Date = l_LoadingDockDisplayDates(l_LoadingDockDisplayDates.Count - 1)
                 ' Shift-click builds the range from the last date in the list to the clicked date,
                 ' so the list must not be empty. The old list is cleared before GetDateRange
                 ' returns a new one, which then replaces it.
                 l_LoadingDockDisplayDates.Clear()
-                l_LoadingDockDisplayDates = GetDateRange(dteMinDate, e.Start)
+                l_LoadingDockDisplayDates = GetDateRange(dteLastDate, e.Start)
             Else
                 'single date only
                 l_LoadingDockDisplayDates.Clear()
@@ -937,7 +937,6 @@ Partial Public Class calbeVelDayView
                 'second param will be the appointment object
 
 
-                Dim objAllArgs As DayViewArgsShipmentChange
                 Dim objDva As New calbeVelDayView.DayViewArgsShipmentChange
 
                 If Not e.Appointment.Tag Is Nothing Then
@@ -953,27 +952,21 @@ Partial Public Class calbeVelDayView
                     End If
                 End If
 
-                ' objAllArgs and objDva are the same object, so every value set through objAllArgs
-                ' lands on objDva. Setting objAllArgs to Nothing further down only drops that
-                ' second reference.
-                objAllArgs = objDva
-                objAllArgs.argDbiAppointment = e.Appointment
+                objDva.argDbiAppointment = e.Appointment
 
-                objAllArgs.argLoadingDock = MainSELLEREXObjects.GetLoadingDockFromGUID(e.Appointment.Tag.LoadingDockID)
-                objAllArgs.argShipment = e.Appointment.Tag
-                objAllArgs.argWarehouse = MainSELLEREXObjects.GetWarehouseFromGUID(objAllArgs.argLoadingDock.WarehouseID)
-                objAllArgs.argSELLEREXObject = MainSELLEREXObjects
+                objDva.argLoadingDock = MainSELLEREXObjects.GetLoadingDockFromGUID(e.Appointment.Tag.LoadingDockID)
+                objDva.argShipment = e.Appointment.Tag
+                objDva.argWarehouse = MainSELLEREXObjects.GetWarehouseFromGUID(objDva.argLoadingDock.WarehouseID)
+                objDva.argSELLEREXObject = MainSELLEREXObjects
                 ' The old times and description must be read from the shipment here, before the
                 ' shipment is given the new times further down. The rollback branch restores from
                 ' these values.
-                objAllArgs.argsOldTimeStart = e.Appointment.Tag.SchedStartTime
-                objAllArgs.argsOldTimeEnd = e.Appointment.Tag.SchedEndTime
-                objAllArgs.argsNewTimeStart = e.Appointment.Start
-                objAllArgs.argsNewTimeEnd = e.Appointment.End
-                objAllArgs.argsDetailNew = e.Appointment.Text
-                objAllArgs.argsDetailOld = e.Appointment.Tag.Description
-
-                objAllArgs = Nothing
+                objDva.argsOldTimeStart = e.Appointment.Tag.SchedStartTime
+                objDva.argsOldTimeEnd = e.Appointment.Tag.SchedEndTime
+                objDva.argsNewTimeStart = e.Appointment.Start
+                objDva.argsNewTimeEnd = e.Appointment.End
+                objDva.argsDetailNew = e.Appointment.Text
+                objDva.argsDetailOld = e.Appointment.Tag.Description
 
                 ' If the drag leaves the end before the start, the appointment keeps its original
                 ' length from the old end. For example, a shipment of 09:00 to 10:30 (5400
@@ -987,13 +980,11 @@ Partial Public Class calbeVelDayView
                 ' The shipment is updated before clShipmentBeforeChange is raised, so handlers see
                 ' the new times and dock on argShipment. If a handler clears Allow, the else
                 ' branch puts them back.
-                Dim obj As objShipment = objDva.argShipment
-                obj.SchedStartTime = e.Appointment.Start
-                obj.SchedEndTime = e.Appointment.End
+                objDva.argShipment.SchedStartTime = e.Appointment.Start
+                objDva.argShipment.SchedEndTime = e.Appointment.End
                 If objDva.argIsShipmentLoadingDockTransfer = True Then
-                    obj.LoadingDockID = objDva.argShipmentLoadingDockTransferTo.LoadingDockID
+                    objDva.argShipment.LoadingDockID = objDva.argShipmentLoadingDockTransferTo.LoadingDockID
                 End If
-                obj = Nothing
 
                 RaiseEvent clShipmentBeforeChange(Me, objDva)
                 If objDva.Allow = True Then

@@ -1338,8 +1338,8 @@ Namespace ControlLibrary
             l_UnAffectedLoadingDocks = New List(Of objLoadingDock)
             For Each currentWarehouse As objWarehouse In SELLEREXObjects.Warehouses
 
-                Dim tempMenu1 As New ToolStripMenuItem
-                Dim tempMenu2 As New ToolStripMenuItem
+                Dim tempMenu1 As ToolStripMenuItem
+                Dim tempMenu2 As ToolStripMenuItem
 
 
                 tempMenu1 = CType(menuRemoveLoadingDock.DropDownItems.Add(currentWarehouse.Description), ToolStripMenuItem)
@@ -1423,8 +1423,8 @@ Namespace ControlLibrary
             l_UnAffectedLoadingDocks = New List(Of objLoadingDock)
             For Each currentWarehouse As objWarehouse In SELLEREXObjects.Warehouses
 
-                Dim tempMenu1 As New ToolStripMenuItem
-                Dim tempMenu2 As New ToolStripMenuItem
+                Dim tempMenu1 As ToolStripMenuItem
+                Dim tempMenu2 As ToolStripMenuItem
 
                 tempMenu1 = CType(menuRemoveLoadingDock.DropDownItems.Add(currentWarehouse.Description), ToolStripMenuItem)
                 tempMenu2 = CType(menuAddLoadingDock.DropDownItems.Add(currentWarehouse.Description), ToolStripMenuItem)
@@ -1944,9 +1944,7 @@ Namespace ControlLibrary
 #Region " LoadingDockException Support "
         Private Sub LoadingDockExceptionRemoveLoadingDock(ByVal sender As Object, ByVal e As EventArgs)
             Dim argsEvent As New SELLEREXObjectRemoveArgs
-            Dim AffectedLoadingDock As objLoadingDock
-            AffectedLoadingDock = CType(sender.tag.MenuItemObject, objLoadingDock)
-            argsEvent.argsLoadingDockToRemove = AffectedLoadingDock
+            argsEvent.argsLoadingDockToRemove = CType(sender.tag.MenuItemObject, objLoadingDock)
             argsEvent.argsLoadingDockExceptionToRemoveFrom = CType(sender.tag.MainObject, objLoadingDockException)
 
             argsEvent.argsSELLEREXObject = Me.SELLEREXObjects
@@ -2040,9 +2038,7 @@ Namespace ControlLibrary
 #Region " RecurrenceLoadingDockException Support "
         Private Sub RecurrenceLoadingDockExceptionRemoveLoadingDock(ByVal sender As Object, ByVal e As EventArgs)
             Dim argsEvent As New SELLEREXObjectRemoveArgs
-            Dim AffectedLoadingDock As objLoadingDock
-            AffectedLoadingDock = CType(sender.tag.MenuItemObject, objLoadingDock)
-            argsEvent.argsLoadingDockToRemove = AffectedLoadingDock
+            argsEvent.argsLoadingDockToRemove = CType(sender.tag.MenuItemObject, objLoadingDock)
             argsEvent.argsRecurrenceLoadingDockExceptionToRemoveFrom = CType(sender.tag.MainObject, objRecurrence)
 
             argsEvent.argsSELLEREXObject = Me.SELLEREXObjects
@@ -2262,8 +2258,7 @@ Namespace ControlLibrary
             'INSTRUCTION: Disable Timer & Update Data
             '----------------------------------------------------------
             l_UpdateDataTimer.Enabled = False
-            Dim EventArgs As New EventArgs
-            DataUpdated(Me, EventArgs)
+            DataUpdated(Me, New EventArgs)
 
         End Sub
         Public Sub TriggerUpdateDataTimer()

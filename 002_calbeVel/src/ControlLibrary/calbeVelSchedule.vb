@@ -347,7 +347,6 @@ Partial Public Class calbeVelSchedule
             tmpSchedItemWarehouse.ReadOnly = True
             Me.dbiScheduleMain.Items.Add(tmpSchedItemWarehouse)
             For Each curLoadingDock As objLoadingDock In curWarehouse.LoadingDocks
-                Dim cmpGUID As Guid = curLoadingDock.LoadingDockID
                 Dim tmpSchedItemLoadingDock As New Schedule.dbiScheduleItem
                 tmpSchedItemLoadingDock.Text = curLoadingDock.Description
                 tmpSchedItemLoadingDock.Tag = curLoadingDock
@@ -504,7 +503,6 @@ Partial Public Class calbeVelSchedule
         Dim currentVertPos As Long = Me.dbiScheduleMain.VertScrollValue
         Dim ViewHours As Long
         Dim ViewFreq As Long
-        Dim ViewDivisions As Long
         Dim TimeDistance As Long
         Dim VisiblePixels As Long
         ' This is the width left for the timeline after the list, the splitter and a fixed 18
@@ -687,7 +685,6 @@ Partial Public Class calbeVelSchedule
     Private Sub CalcColor(ByVal CargoTypesToCheck As List(Of Guid), _
                           ByVal LoadingDockItem As Schedule.dbiScheduleItem)
         Dim curLoadingDock As objLoadingDock = LoadingDockItem.Tag
-        Dim BackColor As Color
         Dim AllMatch As Boolean = True
         Dim PartialMatch As Boolean = False
         ' With an empty list, AllMatch stays True and every dock gets the full-match colour. With
@@ -775,12 +772,12 @@ Partial Public Class calbeVelSchedule
         Dim curShipment As objShipment = Me.MainSELLEREXObjects.GetShipmentFromGUID(ShipmentID)
         ' The warehouse is expanded before EnsureVisible so that the dock row can be scrolled into
         ' view.
-        Dim beSched As Schedule.dbiTimeBarItem = Me.GetTimebarByShipmentID(curShipment.ShipmentID)
+        Dim ShipmentTimeBar As Schedule.dbiTimeBarItem = Me.GetTimebarByShipmentID(curShipment.ShipmentID)
         Dim SchedItem As Schedule.dbiScheduleItem = Me.GetSchedItemByLoadingDockID(curShipment.LoadingDockID)
         Dim WarehouseItem = Me.GetSchedItemByWarehouseID(Me.MainSELLEREXObjects.GetLoadingDockFromGUID(curShipment.LoadingDockID).WarehouseID)
         WarehouseItem.Expand()
         Me.dbiScheduleMain.EnsureVisible(SchedItem)
-        Me.dbiScheduleMain.ScrollToDateTime(beSched.Start, 0)
+        Me.dbiScheduleMain.ScrollToDateTime(ShipmentTimeBar.Start, 0)
     End Sub
     Private Sub GetNodeExpansion()
         Me.l_SchedItemsExpanded.Clear()
@@ -973,7 +970,7 @@ Partial Public Class calbeVelSchedule
         ' The height allows 20 per type plus 20. With 3 types the height is 80 and the rows start
         ' at 22, 40 and 58.
         Dim curYvalue As Integer = 22
-        Const bottomMargin As Integer = 20
+        Const widthMargin As Integer = 20
 
         Dim EndTotal As Integer = 20 + (20 * Me.MainSELLEREXObjects.CargoTypes.Count)
         Dim maxWidth As Integer = 180
@@ -984,15 +981,15 @@ Partial Public Class calbeVelSchedule
             Dim SizeMeasure As SizeF
             With gGraphic
                 SizeMeasure = .MeasureString(curObj.Description, tbfont, FixedSize, StrFormat)
-                ' The width starts at 180 and grows to the widest cargo description. The 20 named
-                ' bottomMargin is then added to the width.
+                ' The width starts at 180 and grows to the widest cargo description. widthMargin is
+                ' then added to the width.
                 If SizeMeasure.Width > maxWidth Then
                     SizeMeasure = .MeasureString(curObj.Description, tbfont, FixedSize, StrFormat)
                     maxWidth = CInt(SizeMeasure.Width)
                 End If
             End With
         Next
-        maxWidth = maxWidth + bottomMargin
+        maxWidth = maxWidth + widthMargin
         Dim bmCargoTip = New Bitmap(maxWidth, EndTotal)
         Dim gCargoTip = Graphics.FromImage(bmCargoTip)
         With gCargoTip
@@ -1249,7 +1246,7 @@ Partial Public Class calbeVelSchedule
                     If Me.HitTest.OverList And Me.g_IsFiltered Then
                         Dim tstSeparator As New System.Windows.Forms.ToolStripSeparator
                         Me.dbiSchedContextMenu.Items.Add(tstSeparator)
-                        Dim FilterByCargoItem As System.Windows.Forms.ToolStripMenuItem = Me.dbiSchedContextMenu.Items.Add("Clear Loading Dock Filters", Nothing, Me.ClearFilterHandler)
+                        Me.dbiSchedContextMenu.Items.Add("Clear Loading Dock Filters", Nothing, Me.ClearFilterHandler)
                     End If
                     Me.dbiSchedContextMenu.Show(System.Windows.Forms.Cursor.Position)
                 End If

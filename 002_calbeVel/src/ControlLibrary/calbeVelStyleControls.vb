@@ -57,7 +57,6 @@ Public Class calbeVelStyleControls
     ''' setting is the caller's, and its root element must match the section paths below.
     ''' </summary>
     Public Sub ImportXMLDocument(ByVal StyleOptions As Object, ByRef myControl As Object, ByVal StyleFile As Xml.XmlDocument)
-        XMLToImport = New Xml.XmlDocument
         XMLToImport = StyleFile
         TriggerImport(StyleOptions, myControl)
 
