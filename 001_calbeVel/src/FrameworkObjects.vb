@@ -28,7 +28,7 @@ Public Class FrameworkObjects
     Private Const OrderDetailUnitVolume = ""
     Private Const OrderDetailQuantity As Double = 1
     Private Const OrderDetailNotes = ""
-    Private Const RecurrenceType As RecurrenceObjectType = RecurrenceObjectType.DockException
+    Private Const RecurrenceObjectTypeDefault As RecurrenceObjectType = RecurrenceObjectType.DockException
     Private Const RecurrenceDescription = "New Recurrence"
     Private Const RecurrenceNotes = ""
     Private Const LDEDescription = "New Loading Dock Exception"
@@ -420,24 +420,23 @@ Public Class FrameworkObjects
         End Function
         ''' <summary>
         ''' Lists every day between the two dates, both ends included, in either argument order.
-        ''' StartDate1 ends up the later date and EndDate1 the earlier, and days count up from
-        ''' EndDate1. Example: the 3rd and the 5th check three days. Each day keeps the earlier
-        ''' date's time of day, so pass midnight values or nothing matches.
+        ''' Days count up from EarlierDate. Example: the 3rd and the 5th check three days. Each day
+        ''' keeps the earlier date's time of day, so pass midnight values or nothing matches.
         ''' </summary>
         Public Function GetGenericExceptions(ByVal startDate As Date, ByVal endDate As Date) As List(Of objGenericException)
             Dim curDateList As New List(Of Date)
-            Dim StartDate1 As Date
-            Dim EndDate1 As Date
+            Dim LaterDate As Date
+            Dim EarlierDate As Date
             If startDate > endDate Then
-                StartDate1 = startDate
-                EndDate1 = endDate
+                LaterDate = startDate
+                EarlierDate = endDate
             Else
-                StartDate1 = endDate
-                EndDate1 = startDate
+                LaterDate = endDate
+                EarlierDate = startDate
             End If
-            Dim daycount As Integer = DateDiff(DateInterval.Day, EndDate1, StartDate1)
+            Dim daycount As Integer = DateDiff(DateInterval.Day, EarlierDate, LaterDate)
             For x = 0 To daycount
-                curDateList.Add(EndDate1.AddDays(x))
+                curDateList.Add(EarlierDate.AddDays(x))
             Next
             Return GetGenericExceptions(curDateList)
         End Function
@@ -1307,7 +1306,7 @@ Public Class FrameworkObjects
         Private l_RecurringEndDate As Date
         Private l_ObjectStartDate As Date
         Private l_ObjectEndDate As Date
-        Private l_ObjectType As RecurrenceObjectType = RecurrenceType
+        Private l_ObjectType As RecurrenceObjectType = RecurrenceObjectTypeDefault
         Private l_Description As String = RecurrenceDescription
         Private l_RecurrenceType As RecurrenceTypes
         Private l_Frequency As Integer = 1
@@ -1523,7 +1522,6 @@ Public Class FrameworkObjects
         ''' </summary>
         Public Function GetRecurrenceDates() As List(Of Date)
             Dim curRecurrenceDates As New List(Of Date)
-            curRecurrenceDates.Clear()
             Select Case RecurrenceType
                 Case RecurrenceTypes.Daily
                     ' The days are counted over the dates, so the end day is included whatever
